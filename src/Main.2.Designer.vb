@@ -1,0 +1,54 @@
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuFileExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTools As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsProgram As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdExit As System.Windows.Forms.Button
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TmrID1 As System.Windows.Forms.Timer
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents mnuToolsUnitsetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsPollingsetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpInstructions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents fraUnits As System.Windows.Forms.GroupBox
+    Friend WithEvents fraResults As System.Windows.Forms.GroupBox
+    Friend WithEvents lstResults As System.Windows.Forms.ListBox
+    Friend WithEvents cmdPollNow As System.Windows.Forms.Button
+    Friend WithEvents mnuFileImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Tmr1Min As System.Windows.Forms.Timer
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents TmrCOM1 As System.Windows.Forms.Timer
+    Friend WithEvents TmrCallProgress1 As System.Windows.Forms.Timer
+    Friend WithEvents TmrDialing1 As System.Windows.Forms.Timer
+    Friend WithEvents TmrCPC1 As System.Windows.Forms.Timer
+    Friend WithEvents TmrStar1 As System.Windows.Forms.Timer
+    Friend WithEvents mnuToolsDiagnostics As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileViewDataFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileViewLogFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DGVStatus As System.Windows.Forms.DataGridView
+    Friend WithEvents TmrJ1 As System.Windows.Forms.Timer
+    Friend WithEvents TmrErr As System.Windows.Forms.Timer
+    Friend WithEvents TmrNote As System.Windows.Forms.Timer
+    Friend WithEvents mnuFileExport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DGVUnits As System.Windows.Forms.DataGridView
+    Friend WithEvents SerialPort2 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort3 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort4 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort5 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort6 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort7 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort8 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort9 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort10 As System.IO.Ports.SerialPort
+    Friend WithEvents TmrDialing2 As System.Windows.Forms.Timer
+    Friend WithEvents TmrDialing3 As System.Windows.Forms.Timer
+    Friend WithEvents TmrDialing4 As System.Windows.Forms.Timer
+    Friend WithEvents TmrDialing5 As System.Windows.Forms.Timer
+    Friend WithEvents TmrDialing6 As System.Windows.Forms.Timer
+    Friend WithEvents TmrDialing7 As System.Windows.Forms.Timer
+    Friend WithEvents TmrDialing8 As System.Windows.Forms.Timer
+    Friend WithEvents TmrDialing9 As System.Windows.Forms.Timer
+End Class

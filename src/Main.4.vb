@@ -1,0 +1,490 @@
+Imports System.IO.Ports
+
+Partial Public Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend pollingAct As Boolean
+    Private pollingPointer(,) As Object
+
+    Private PB100List(,) As String
+    Private StatusTable As DataTable
+
+#Region "Call Progress------------------------------------------------------------------------------------------------------------------------------------------"
+    ''' <summary>
+    ''' Each unit has a fixed port and timer set; this routes a unit number to its own set.
+    ''' </summary>
+    Private Sub CallProgressPrepSelect(PB100 As Integer)
+        Select Case PB100
+            Case 1
+                CallProgressPrep(1, SerialPort1, TmrCOM1, TmrCallProgress1)
+            Case 2
+                CallProgressPrep(2, SerialPort2, TmrCOM2, TmrCallProgress2)
+            Case 3
+                CallProgressPrep(3, SerialPort3, TmrCOM3, TmrCallProgress3)
+            Case 4
+                CallProgressPrep(4, SerialPort4, TmrCOM4, TmrCallProgress4)
+            Case 5
+                CallProgressPrep(5, SerialPort5, TmrCOM5, TmrCallProgress5)
+            Case 6
+                CallProgressPrep(6, SerialPort6, TmrCOM6, TmrCallProgress6)
+            Case 7
+                CallProgressPrep(7, SerialPort7, TmrCOM7, TmrCallProgress7)
+            Case 8
+                CallProgressPrep(8, SerialPort8, TmrCOM8, TmrCallProgress8)
+            Case 9
+                CallProgressPrep(9, SerialPort9, TmrCOM9, TmrCallProgress9)
+            ' Any value other than 1 to 9, including 0 or anything above 10, is handled as unit
+            ' 10.
+            Case Else
+                CallProgressPrep(10, SerialPort10, TmrCOM10, TmrCallProgress10)
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Starts call progress for one unit: sends Q, logs any reply, then arms TmrCOM as the overall
+    ''' response limit and TmrCallProgress for the first poll.
+    ''' </summary>
+    Private Sub CallProgressPrep(PB100 As Integer, SerPort As SerialPort, TmrCOM As Timer, TmrCallProgress As Timer)
+        Dim Tmes As String = String.Empty
+        Dim Rmes As String = String.Empty
+
+        'COM Transmit ****************************************************************************************************
+        Try
+            Tmes = "Q"
+            SerPort.WriteLine(Tmes)
+            ' Selecting the newly added entry keeps the log scrolled to the latest line.
+            lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " T: " & Tmes)
+        Catch ex As Exception
+            ' The unit is requeued only while its retry count is at least 0 and below sys(2). A
+            ' unit at the limit is dropped. Write failures requeue with the same count, while busy
+            ' and response timeouts add one.
+            If CInt(PB100List(2, PB100 - 1)) < sys(2) And CInt(PB100List(2, PB100 - 1)) >= 0 Then
+                ' A non-empty first slot means the queue already holds an entry, so one column is
+                ' appended. An empty first slot is reused instead. ReDim Preserve can only grow
+                ' the last dimension, which is why entries are stored as columns. For example, 3
+                ' columns become 4, and the new entry goes in column 3.
+                If Not String.IsNullOrEmpty(pollingPointer(0, 0)) Then ReDim Preserve pollingPointer(1, pollingPointer.GetLength(1))
+                pollingPointer(0, pollingPointer.GetLength(1) - 1) = PB100List(1, PB100 - 1)
+                pollingPointer(1, pollingPointer.GetLength(1) - 1) = PB100List(2, PB100 - 1)
+            End If
+
+            ' A write failure requeues the unit, hands over to Next_Unit, then marks the unit
+            ' DISABLED in PB100List.
+            Next_Unit(False, "PB100 #" & PB100 & " Call Progress reset timeout", PB100)
+            lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " DISABLED ex.message: " & ex.Message)
+            PB100List(0, PB100 - 1) = "DISABLED"
+            Exit Sub
+        End Try
+
+        Try
+            ' The reply to Q is only logged. A read failure is ignored and the call progress
+            ' timers still start.
+            Rmes = SerPort.ReadLine()
+            lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " R: " & Rmes)
+
+        Catch ex As Exception
+
+        End Try
+
+        ' Stop and Start restart the countdown from zero, so each new call gets the full response
+        ' time.
+        TmrCOM.Stop()
+        ' The first three characters of timing(3) are read as whole seconds; a value starting
+        ' "045" gives 45000 ms. timing(3) must be at least three characters with a numeric prefix,
+        ' or this throws.
+        TmrCOM.Interval = CInt(timing(3).Substring(0, 3)) * 1000
+        TmrCOM.Start()
+
+        ' The first progress poll comes one second after Q; later polls follow every 500 ms.
+        TmrCallProgress.Interval = 1000
+        TmrCallProgress.Start()
+    End Sub
+
+    Private Sub TmrCallProgress1_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress1.Tick
+        ' Each Tick handler stops its own timer first so it acts as a one-shot. The routine
+        ' restarts a timer only when another round is due.
+        TmrCallProgress1.Stop()
+        TmrCallProgress_Routine(1, SerialPort1, TmrCOM1, TmrCallProgress1, TmrStar1)
+    End Sub
+
+    Private Sub TmrCallProgress2_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress2.Tick
+        TmrCallProgress2.Stop()
+        TmrCallProgress_Routine(2, SerialPort2, TmrCOM2, TmrCallProgress2, TmrStar2)
+    End Sub
+
+    Private Sub TmrCallProgress3_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress3.Tick
+        TmrCallProgress3.Stop()
+        TmrCallProgress_Routine(3, SerialPort3, TmrCOM3, TmrCallProgress3, TmrStar3)
+    End Sub
+
+    Private Sub TmrCallProgress4_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress4.Tick
+        TmrCallProgress4.Stop()
+        TmrCallProgress_Routine(4, SerialPort4, TmrCOM4, TmrCallProgress4, TmrStar4)
+    End Sub
+
+    Private Sub TmrCallProgress5_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress5.Tick
+        TmrCallProgress5.Stop()
+        TmrCallProgress_Routine(5, SerialPort5, TmrCOM5, TmrCallProgress5, TmrStar5)
+    End Sub
+
+    Private Sub TmrCallProgress6_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress6.Tick
+        TmrCallProgress6.Stop()
+        TmrCallProgress_Routine(6, SerialPort6, TmrCOM6, TmrCallProgress6, TmrStar6)
+    End Sub
+
+    Private Sub TmrCallProgress7_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress7.Tick
+        TmrCallProgress7.Stop()
+        TmrCallProgress_Routine(7, SerialPort7, TmrCOM7, TmrCallProgress7, TmrStar7)
+    End Sub
+
+    Private Sub TmrCallProgress8_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress8.Tick
+        TmrCallProgress8.Stop()
+        TmrCallProgress_Routine(8, SerialPort8, TmrCOM8, TmrCallProgress8, TmrStar8)
+    End Sub
+
+    Private Sub TmrCallProgress9_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress9.Tick
+        TmrCallProgress9.Stop()
+        TmrCallProgress_Routine(9, SerialPort9, TmrCOM9, TmrCallProgress9, TmrStar9)
+    End Sub
+
+    Private Sub TmrCallProgress10_Tick(sender As Object, e As EventArgs) Handles TmrCallProgress10.Tick
+        TmrCallProgress10.Stop()
+        TmrCallProgress_Routine(10, SerialPort10, TmrCOM10, TmrCallProgress10, TmrStar10)
+    End Sub
+
+    ''' <summary>
+    ''' One progress poll: sends P, reads a three-byte status, then dials, requeues on busy, or
+    ''' polls again.
+    ''' </summary>
+    Private Sub TmrCallProgress_Routine(PB100 As Integer, SerPort As SerialPort, TmrCOM As Timer, TmrCallProgress As Timer, TmrStar As Timer)
+        Dim Tmes As String = String.Empty
+        Dim Rmes As String = String.Empty
+        Dim Rarr(10) As Integer
+
+        ' Polling goes on only while the response timer is still counting. Once TmrCOM ticks it
+        ' stops itself, and any later call progress tick does nothing.
+        If TmrCOM.Enabled = True And pollingAct = True Then
+            'COM Transmit ****************************************************************************************************
+            Try
+                Tmes = "P"
+                SerPort.WriteLine(Tmes)
+                lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " T: " & Tmes)
+            Catch ex As Exception
+                If CInt(PB100List(2, PB100 - 1)) < sys(2) And CInt(PB100List(2, PB100 - 1)) >= 0 Then
+                    If Not String.IsNullOrEmpty(pollingPointer(0, 0)) Then ReDim Preserve pollingPointer(1, pollingPointer.GetLength(1))
+                    pollingPointer(0, pollingPointer.GetLength(1) - 1) = PB100List(1, PB100 - 1)
+                    pollingPointer(1, pollingPointer.GetLength(1) - 1) = PB100List(2, PB100 - 1)
+                End If
+
+                Next_Unit(False, "PB100 #" & PB100 & " Call Progress REQ timeout", PB100)
+                lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " DISABLED ex.message: " & ex.Message)
+                PB100List(0, PB100 - 1) = "DISABLED"
+                Exit Sub
+            End Try
+
+            Try
+                Dim Rs As String = String.Empty
+
+                ' This timeout stays set on the port, so it also bounds later ReadLine calls in
+                ' CallProgressPrep.
+                SerPort.ReadTimeout = 500
+                ' Exactly three bytes are read, each waiting up to 500 ms. DoEvents lets the form
+                ' and the other units' timers run between bytes, so another unit's Tick handler
+                ' can run in the middle of this loop.
+                For c As Integer = 0 To 2
+                    Application.DoEvents()
+                    Rarr(c) = SerPort.ReadByte()
+                    If c = 1 Then
+                        Rs &= Convert.ToString(Rarr(c), 2) & " "
+                    Else
+                        Rs &= Convert.ToChar(Rarr(c)) & " "
+                    End If
+                Next
+
+                lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " R: " & Rs)
+
+                ' Only the second byte is inspected. Bit 8 or bit 16 starts the dial step after
+                ' 100 ms. Bit 4 is checked only when neither is set, so a byte with both 4 and 8
+                ' set dials rather than requeueing. If no bit matches, polling repeats in 500 ms.
+                If (Rarr(1) And 8) <> 0 Then
+                    TmrStar.Interval = 100
+                    TmrStar.Start()
+                    Exit Sub
+                ElseIf (Rarr(1) And 16) <> 0 Then
+                    TmrStar.Interval = 100
+                    TmrStar.Start()
+                    Exit Sub
+                ElseIf (Rarr(1) And 4) <> 0 Then
+                    If CInt(PB100List(2, PB100 - 1)) < sys(2) And CInt(PB100List(2, PB100 - 1)) >= 0 Then
+                        If Not String.IsNullOrEmpty(pollingPointer(0, 0)) Then ReDim Preserve pollingPointer(1, pollingPointer.GetLength(1))
+                        pollingPointer(0, pollingPointer.GetLength(1) - 1) = PB100List(1, PB100 - 1)
+                        ' Busy counts as a retry, so the requeued entry carries the count plus
+                        ' one.
+                        pollingPointer(1, pollingPointer.GetLength(1) - 1) = PB100List(2, PB100 - 1) + 1
+                    End If
+
+                    Next_Unit(False, "PB100 #" & PB100 & " Busy signal detected", PB100)
+                    Exit Sub
+                End If
+            Catch ex As TimeoutException
+                TmrCallProgress.Interval = 500
+                TmrCallProgress.Start()
+                Exit Sub
+            Catch ex As Exception
+                If CInt(PB100List(2, PB100 - 1)) < sys(2) And CInt(PB100List(2, PB100 - 1)) >= 0 Then
+                    If Not String.IsNullOrEmpty(pollingPointer(0, 0)) Then ReDim Preserve pollingPointer(1, pollingPointer.GetLength(1))
+                    pollingPointer(0, pollingPointer.GetLength(1) - 1) = PB100List(1, PB100 - 1)
+                    pollingPointer(1, pollingPointer.GetLength(1) - 1) = PB100List(2, PB100 - 1)
+                End If
+                Next_Unit(False, "PB100 #" & PB100 & " Call Progress ACK timeout", PB100)
+
+                lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " DISABLED ex.message: " & ex.Message)
+                PB100List(0, PB100 - 1) = "DISABLED"
+                Exit Sub
+            End Try
+
+            TmrCallProgress.Interval = 500
+            TmrCallProgress.Start()
+        End If
+    End Sub
+#End Region
+
+#Region "Errors Timers-----------------------------------------------------------------------------------------------------"
+    Private Sub TmrCOM1_Tick(sender As Object, e As EventArgs) Handles TmrCOM1.Tick
+        TmrCOM1.Stop()
+        TmrCOM_Routine(1)
+    End Sub
+
+    Private Sub TmrCOM2_Tick(sender As Object, e As EventArgs) Handles TmrCOM2.Tick
+        TmrCOM2.Stop()
+        TmrCOM_Routine(2)
+    End Sub
+
+    Private Sub TmrCOM3_Tick(sender As Object, e As EventArgs) Handles TmrCOM3.Tick
+        TmrCOM3.Stop()
+        TmrCOM_Routine(3)
+    End Sub
+
+    Private Sub TmrCOM4_Tick(sender As Object, e As EventArgs) Handles TmrCOM4.Tick
+        TmrCOM4.Stop()
+        TmrCOM_Routine(4)
+    End Sub
+
+    Private Sub TmrCOM5_Tick(sender As Object, e As EventArgs) Handles TmrCOM5.Tick
+        TmrCOM5.Stop()
+        TmrCOM_Routine(5)
+    End Sub
+
+    Private Sub TmrCOM6_Tick(sender As Object, e As EventArgs) Handles TmrCOM6.Tick
+        TmrCOM6.Stop()
+        TmrCOM_Routine(6)
+    End Sub
+
+    Private Sub TmrCOM7_Tick(sender As Object, e As EventArgs) Handles TmrCOM7.Tick
+        TmrCOM7.Stop()
+        TmrCOM_Routine(7)
+    End Sub
+
+    Private Sub TmrCOM8_Tick(sender As Object, e As EventArgs) Handles TmrCOM8.Tick
+        TmrCOM8.Stop()
+        TmrCOM_Routine(8)
+    End Sub
+
+    Private Sub TmrCOM9_Tick(sender As Object, e As EventArgs) Handles TmrCOM9.Tick
+        TmrCOM9.Stop()
+        TmrCOM_Routine(9)
+    End Sub
+
+    Private Sub TmrCOM10_Tick(sender As Object, e As EventArgs) Handles TmrCOM10.Tick
+        TmrCOM10.Stop()
+        TmrCOM_Routine(10)
+    End Sub
+
+    ''' <summary>
+    ''' TmrCOM ticking means the unit did not finish within the response time. This counts as a
+    ''' retry, so the requeued count goes up by one.
+    ''' </summary>
+    Private Sub TmrCOM_Routine(PB100 As Integer)
+        If CInt(PB100List(2, PB100 - 1)) < sys(2) And CInt(PB100List(2, PB100 - 1)) >= 0 Then
+            If Not String.IsNullOrEmpty(pollingPointer(0, 0)) Then ReDim Preserve pollingPointer(1, pollingPointer.GetLength(1))
+            pollingPointer(0, pollingPointer.GetLength(1) - 1) = PB100List(1, PB100 - 1)
+            pollingPointer(1, pollingPointer.GetLength(1) - 1) = PB100List(2, PB100 - 1) + 1
+        End If
+
+        Next_Unit(False, "PB100 #" & PB100 & " Response timeout", PB100)
+    End Sub
+
+    Private Sub TmrStar1_Tick(sender As Object, e As EventArgs) Handles TmrStar1.Tick
+        TmrStar1.Stop()
+        TmrStar_Routine(1, SerialPort1, TmrStar1, TmrCOM1, TmrID1)
+    End Sub
+
+    Private Sub TmrStar2_Tick(sender As Object, e As EventArgs) Handles TmrStar2.Tick
+        TmrStar2.Stop()
+        TmrStar_Routine(2, SerialPort2, TmrStar2, TmrCOM2, TmrID2)
+    End Sub
+
+    Private Sub TmrStar3_Tick(sender As Object, e As EventArgs) Handles TmrStar3.Tick
+        TmrStar3.Stop()
+        TmrStar_Routine(3, SerialPort3, TmrStar3, TmrCOM3, TmrID3)
+    End Sub
+
+    Private Sub TmrStar4_Tick(sender As Object, e As EventArgs) Handles TmrStar4.Tick
+        TmrStar4.Stop()
+        TmrStar_Routine(4, SerialPort4, TmrStar4, TmrCOM4, TmrID4)
+    End Sub
+
+    Private Sub TmrStar5_Tick(sender As Object, e As EventArgs) Handles TmrStar5.Tick
+        TmrStar5.Stop()
+        TmrStar_Routine(5, SerialPort5, TmrStar5, TmrCOM5, TmrID5)
+    End Sub
+
+    Private Sub TmrStar6_Tick(sender As Object, e As EventArgs) Handles TmrStar6.Tick
+        TmrStar6.Stop()
+        TmrStar_Routine(6, SerialPort6, TmrStar6, TmrCOM6, TmrID6)
+    End Sub
+
+    Private Sub TmrStar7_Tick(sender As Object, e As EventArgs) Handles TmrStar7.Tick
+        TmrStar7.Stop()
+        TmrStar_Routine(7, SerialPort7, TmrStar7, TmrCOM7, TmrID7)
+    End Sub
+
+    Private Sub TmrStar8_Tick(sender As Object, e As EventArgs) Handles TmrStar8.Tick
+        TmrStar8.Stop()
+        TmrStar_Routine(8, SerialPort8, TmrStar8, TmrCOM8, TmrID8)
+    End Sub
+
+    Private Sub TmrStar9_Tick(sender As Object, e As EventArgs) Handles TmrStar9.Tick
+        TmrStar9.Stop()
+        TmrStar_Routine(9, SerialPort9, TmrStar9, TmrCOM9, TmrID9)
+    End Sub
+
+    Private Sub TmrStar10_Tick(sender As Object, e As EventArgs) Handles TmrStar10.Tick
+        TmrStar10.Stop()
+        TmrStar_Routine(10, SerialPort10, TmrStar10, TmrCOM10, TmrID10)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the unit as testing in StatusTable, sends D*, then schedules the repeat dial and the
+    ''' ID timer while TmrCOM still runs.
+    ''' </summary>
+    Private Sub TmrStar_Routine(PB100 As Integer, SerPort As SerialPort, TmrStar As Timer, TmrCOM As Timer, TmrID As Timer)
+        Dim Raw(3) As Object
+
+        'Call back Raw
+        If sys(3) = "Unit Name" Then
+            ' The label in sys(3) picks which phones rows fill column 0: row 0, 3 or 1, or a pair
+            ' joined by " + ". Any other label leaves column 0 empty.
+            Raw(0) = phones(0, PB100List(1, PB100 - 1))
+
+        ElseIf sys(3) = "ID Number" Then
+            Raw(0) = phones(3, PB100List(1, PB100 - 1))
+
+        ElseIf sys(3) = "Phone Number" Then
+            Raw(0) = phones(1, PB100List(1, PB100 - 1))
+
+        ElseIf sys(3) = "Name + ID" Then
+            Raw(0) = phones(0, PB100List(1, PB100 - 1)) & " + " & phones(3, PB100List(1, PB100 - 1))
+
+        ElseIf sys(3) = "Name + Phone" Then
+            Raw(0) = phones(0, PB100List(1, PB100 - 1)) & " + " & phones(1, PB100List(1, PB100 - 1))
+
+        ElseIf sys(3) = "ID + Phone" Then
+            Raw(0) = phones(3, PB100List(1, PB100 - 1)) & " + " & phones(1, PB100List(1, PB100 - 1))
+        End If
+        Raw(1) = "Testing..."
+        Raw(2) = "Waiting for ID Response... "
+        Raw(3) = PB100List(1, PB100 - 1)
+
+        'Add retry detect and append Raw
+        If PB100List(2, PB100 - 1) > 0 Then Raw(2) += "Retry No. " & PB100List(2, PB100 - 1)
+
+        'Access and append StatusTable
+        Dim StatursTableRow As DataRow
+        Dim StatursTableRowIndex As Integer
+        ' Rows.Find needs a primary key on StatusTable matching the phones index held in Raw(3).
+        ' If no row has that key it returns Nothing, and the ItemArray assignment below throws.
+        StatursTableRow = StatusTable.Rows.Find(Raw(3))
+        StatursTableRowIndex = StatusTable.Rows.IndexOf(StatursTableRow)
+        ' ItemArray replaces all four columns at once, so the status text and any earlier retry
+        ' note are overwritten on every dial.
+        StatursTableRow.ItemArray = Raw
+        ' The table row index is used as the grid row index, which holds only while the grid shows
+        ' the table in its own row order.
+        Me.DGVStatus.CurrentCell = Me.DGVStatus.Item(0, StatursTableRowIndex)
+
+        Try
+            SerPort.WriteLine("D*")
+            lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " T: D*")
+        Catch ex As Exception
+            If CInt(PB100List(2, PB100 - 1)) < sys(2) And CInt(PB100List(2, PB100 - 1)) >= 0 Then
+                If Not String.IsNullOrEmpty(pollingPointer(0, 0)) Then ReDim Preserve pollingPointer(1, pollingPointer.GetLength(1))
+                pollingPointer(0, pollingPointer.GetLength(1) - 1) = PB100List(1, PB100 - 1)
+                pollingPointer(1, pollingPointer.GetLength(1) - 1) = PB100List(2, PB100 - 1)
+            End If
+            Next_Unit(False, "PB100 #" & PB100 & " TmrStar Dial timeout", PB100)
+            lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " DISABLED ex.message: " & ex.Message)
+            PB100List(0, PB100 - 1) = "DISABLED"
+            Exit Sub
+        End Try
+
+        ' After the first D*, it is sent again every 15 seconds while TmrCOM still runs. TmrID is
+        ' started only when not already running, so repeat dials do not restart its countdown.
+        TmrStar.Interval = 15000
+
+        If TmrCOM.Enabled Then TmrStar.Start()
+
+        If TmrCOM.Enabled = True And TmrID.Enabled = False Then TmrID.Start()
+    End Sub
+
+    Private Sub TmrID1_Tick(sender As Object, e As EventArgs) Handles TmrID1.Tick
+        TmrID1.Stop()
+        TmrID_Routine(1, SerialPort1, TmrCOM1, TmrID1, TmrStar1)
+    End Sub
+
+    Private Sub TmrID2_Tick(sender As Object, e As EventArgs) Handles TmrID2.Tick
+        TmrID2.Stop()
+        TmrID_Routine(2, SerialPort2, TmrCOM2, TmrID2, TmrStar2)
+    End Sub
+
+    Private Sub TmrID3_Tick(sender As Object, e As EventArgs) Handles TmrID3.Tick
+        TmrID3.Stop()
+        TmrID_Routine(3, SerialPort3, TmrCOM3, TmrID3, TmrStar3)
+    End Sub
+
+    Private Sub TmrID4_Tick(sender As Object, e As EventArgs) Handles TmrID4.Tick
+        TmrID4.Stop()
+        TmrID_Routine(4, SerialPort4, TmrCOM4, TmrID4, TmrStar4)
+    End Sub
+
+    Private Sub TmrID5_Tick(sender As Object, e As EventArgs) Handles TmrID5.Tick
+        TmrID5.Stop()
+        TmrID_Routine(5, SerialPort5, TmrCOM5, TmrID5, TmrStar5)
+    End Sub
+
+    Private Sub TmrID6_Tick(sender As Object, e As EventArgs) Handles TmrID6.Tick
+        TmrID6.Stop()
+        TmrID_Routine(6, SerialPort6, TmrCOM6, TmrID6, TmrStar6)
+    End Sub
+
+    Private Sub TmrID7_Tick(sender As Object, e As EventArgs) Handles TmrID7.Tick
+        TmrID7.Stop()
+        TmrID_Routine(7, SerialPort7, TmrCOM7, TmrID7, TmrStar7)
+    End Sub
+
+    Private Sub TmrID8_Tick(sender As Object, e As EventArgs) Handles TmrID8.Tick
+        TmrID8.Stop()
+        TmrID_Routine(8, SerialPort8, TmrCOM8, TmrID8, TmrStar8)
+    End Sub
+
+    Private Sub TmrID9_Tick(sender As Object, e As EventArgs) Handles TmrID9.Tick
+        TmrID9.Stop()
+        TmrID_Routine(9, SerialPort9, TmrCOM9, TmrID9, TmrStar9)
+    End Sub
+
+    Private Sub TmrID10_Tick(sender As Object, e As EventArgs) Handles TmrID10.Tick
+        TmrID10.Stop()
+        TmrID_Routine(10, SerialPort10, TmrCOM10, TmrID10, TmrStar10)
+    End Sub
+#End Region
+End Class

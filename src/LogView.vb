@@ -88,7 +88,7 @@ Public Class LogView
         logmonth = Format(LogDate, "MMM").ToString
         ' In weekly mode the middle part is the week number counted from Sunday, so week 5 gives
         ' "yyyy-5 success.log".
-        logweek = DatePart("ww", LogDate, , vbSunday).ToString
+        logweek = DatePart("ww", LogDate, vbSunday, vbFirstJan1).ToString
         ' The tag is a space for polling and " P" for programming, giving names like "yyyy-MMM
         ' success.log" and "yyyy-MMM Psuccess.log".
         Dim prog As String = " "
@@ -118,7 +118,7 @@ Public Class LogView
             Else
                 SuccessTable.Clear()
                 FailureTable.Clear()
-                TextBox1.Text = "No Log files for Week #" & DatePart("ww", LogDate, , vbSunday).ToString & " " & logyear
+                TextBox1.Text = "No Log files for Week #" & DatePart("ww", LogDate, vbSunday, vbFirstJan1).ToString & " " & logyear
                 TmrUpdate.Stop()
                 BtnAddMonth.Enabled = True
                 BtnMinusMonth.Enabled = True
@@ -136,7 +136,7 @@ Public Class LogView
         If Main.sys(13) = "Month" Then
             TextBox1.Text = "Log files for: " & Format(LogDate, "MMMM").ToString & " " & GDyear
         Else
-            TextBox1.Text = "Log files for: Week #" & DatePart("ww", LogDate, , vbSunday).ToString & " " & GDyear
+            TextBox1.Text = "Log files for: Week #" & DatePart("ww", LogDate, vbSunday, vbFirstJan1).ToString & " " & GDyear
         End If
         'Success File Load
         Dim strDelimiter As String = vbTab

@@ -40,6 +40,23 @@ Partial Public Class Main
     Dim ComErr As String
     Dim ComNote As String
     Dim UnitsTable As DataTable
+    Dim UnitsSet As New DataSet("Units")
+    Dim StatusSet As New DataSet("Status")
+    Dim appdata As String
+    Dim netfile As String
+    Friend importing As Boolean
+    Friend editing As Boolean
+    Friend pollingset As Boolean
+    Friend programming As Boolean
+    Friend debug As Boolean
+    Dim stopped As Boolean
+    Dim pollnow As Boolean
+    Dim namesloaded As Boolean
+    Dim DGVLoaded As Boolean
+    ''' <summary>
+    ''' One dialing countdown per PB100, index = box number - 1.
+    ''' </summary>
+    Dim DialingCounter(9) As Integer
 
 #End Region
 

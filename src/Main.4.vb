@@ -486,5 +486,181 @@ Partial Public Class Main
         TmrID10.Stop()
         TmrID_Routine(10, SerialPort10, TmrCOM10, TmrID10, TmrStar10)
     End Sub
+
+    ''' <summary>
+    ''' Reads the unit's answer to D*. A "K" line is skipped; the unit's own ID passes it, any other
+    ''' line fails it under the usual retry rule. Either way the repeat dial stops.
+    ''' </summary>
+    Private Sub TmrID_Routine(PB100 As Integer, SerPort As SerialPort, TmrCOM As Timer, TmrID As Timer, TmrStar As Timer)
+        Dim response As String = String.Empty
+        SerPort.ReadTimeout = 500
+        Try
+            response = SerPort.ReadLine()
+        Catch ex As Exception
+            ' No ID yet; keep waiting while the response time lasts.
+            If TmrCOM.Enabled Then TmrID.Start()
+            Exit Sub
+        End Try
+        lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " R: " & response)
+        If response = "K" Then
+            If TmrCOM.Enabled Then TmrID.Start()
+            Exit Sub
+        End If
+
+        TmrStar.Stop()
+        If response = phones(3, PB100List(1, PB100 - 1)) Then
+            Next_Unit(True, "ID Verified", PB100)
+        Else
+            If CInt(PB100List(2, PB100 - 1)) < sys(2) And CInt(PB100List(2, PB100 - 1)) >= 0 Then
+                If Not String.IsNullOrEmpty(pollingPointer(0, 0)) Then ReDim Preserve pollingPointer(1, pollingPointer.GetLength(1))
+                pollingPointer(0, pollingPointer.GetLength(1) - 1) = PB100List(1, PB100 - 1)
+                pollingPointer(1, pollingPointer.GetLength(1) - 1) = PB100List(2, PB100 - 1) + 1
+            End If
+            Next_Unit(False, "PB100 #" & PB100 & " Wrong ID received: " & response, PB100)
+        End If
+    End Sub
+#End Region
+
+#Region "Unit Results-------------------------------------------------------------------------------------------------------"
+    ''' <summary>
+    ''' PB100 1 to 10 ends that box's call: its timers stop, its unit is logged and hung up, and its
+    ''' TmrCPC starts the pause before the next call. Any requeue must be done before this call.
+    ''' PB100 0 ends the whole round: every box still in a call is logged and hung up (with none in
+    ''' a call, the queue's head unit is logged), the queue is emptied and the controls return to idle.
+    ''' </summary>
+    Private Sub Next_Unit(ByVal success As Boolean, ByVal reason As String, ByVal PB100 As Integer)
+        Dim parts As Object()
+        If PB100 > 0 Then
+            parts = PB100_Parts(PB100)
+            For t As Integer = 1 To 7
+                parts(t).Stop()
+            Next
+            Log_Unit(success, reason, PB100List(1, PB100 - 1), PB100List(2, PB100 - 1))
+            Hang_Up(PB100, parts(0))
+            ' The box stays WORKING through the pause; its TmrCPC tick frees it.
+            parts(7).Start()
+            Exit Sub
+        End If
+
+        Dim logged As Boolean = False
+        For i As Integer = 1 To 10
+            If PB100List(0, i - 1) = "WORKING" Then
+                parts = PB100_Parts(i)
+                ' A box in its pause has logged its unit already.
+                Dim inCall As Boolean = Not parts(7).Enabled
+                For t As Integer = 1 To 7
+                    parts(t).Stop()
+                Next
+                If inCall Then
+                    Log_Unit(success, reason, PB100List(1, i - 1), PB100List(2, i - 1))
+                    Hang_Up(i, parts(0))
+                    logged = True
+                End If
+                PB100List(0, i - 1) = "ENABLED"
+            End If
+        Next
+        If Not logged And Not String.IsNullOrEmpty(pollingPointer(0, 0)) Then
+            Log_Unit(success, reason, pollingPointer(0, 0), pollingPointer(1, 0))
+        End If
+        ReDim pollingPointer(1, 0)
+
+        lblStatus.Text = reason
+        cmdRun.Enabled = True
+        cmdPollNow.Enabled = True
+        cmdStop.Enabled = False
+        mnuFileImport.Enabled = True
+        mnuToolsUnitsetup.Enabled = True
+        mnuToolsPollingsetup.Enabled = True
+        mnuToolsProgram.Enabled = True
+        stopped = False
+        pollingAct = False
+        pollnow = False
+    End Sub
+
+    ''' <summary>
+    ''' Writes one unit's result to lstResults, its status row and the polling log, and queues a
+    ''' failure for e-mail when notification is on.
+    ''' </summary>
+    Private Sub Log_Unit(ByVal success As Boolean, ByVal reason As String, ByVal unit As Integer, ByVal retry As Integer)
+        Dim td = Now
+        Dim tdate As String = Format(td, "MM/dd/yyyy").ToString
+        Dim ttime As String = Format(td, "hh:mm:ss tt").ToString
+        ' The file names that LogView reads: "yyyy-MMM success.log", or the week number when sys(13)
+        ' is not "Month".
+        Dim logname As String = logpath & "\" & td.Year.ToString & "-" & Format(td, "MMM").ToString
+        If sys(13) <> "Month" Then logname = logpath & "\" & td.Year.ToString & "-" & DatePart("ww", td, vbSunday, vbFirstJan1).ToString
+        Dim status As String = "Fail"
+        If success Then status = "Pass"
+        If retry > 0 Then reason = reason & ", Retry No. " & retry
+
+        lstResults.SelectedIndex = lstResults.Items.Add("Unit: " & phones(0, unit))
+        lstResults.SelectedIndex = lstResults.Items.Add("Phone: " & phones(1, unit))
+        lstResults.SelectedIndex = lstResults.Items.Add("ID: " & phones(3, unit))
+        lstResults.SelectedIndex = lstResults.Items.Add("Result: " & reason)
+        lstResults.SelectedIndex = lstResults.Items.Add(tdate & " " & ttime)
+        lstResults.SelectedIndex = lstResults.Items.Add(String.Empty)
+
+        ' The status row already holds the unit's label in the form sys(3) chose.
+        Dim dr As DataRow = StatusTable.Rows.Find(unit)
+        dr.ItemArray = New Object() {dr(0), status, reason, unit}
+        DGVStatus.CurrentCell = DGVStatus(0, StatusTable.Rows.IndexOf(dr))
+
+        Dim line As String = tdate & vbTab & ttime & vbTab & dr(0) & vbTab & status & vbTab & reason & vbCrLf
+        Try
+            ' Both files get their header line when new, so LogView finds the pair.
+            For Each logfile As String In {logname & " success.log", logname & " failure.log"}
+                If Not My.Computer.FileSystem.FileExists(logfile) Then
+                    My.Computer.FileSystem.WriteAllText(logfile, "Date" & vbTab & "Time" & vbTab & "Unit Name" & vbTab & "Status" & vbTab & "Description" & vbCrLf, False)
+                End If
+            Next
+            My.Computer.FileSystem.WriteAllText(logname & If(success, " success.log", " failure.log"), line, True)
+        Catch ex As Exception
+            lstResults.SelectedIndex = lstResults.Items.Add("Error writing log file: " & ex.Message)
+        End Try
+
+        ' Concise mail is sent by PollingCall at the end of the round; individual mail goes now.
+        If Not success And CBool(email(0)) Then
+            EmailContent.Append(line)
+            If Not CBool(email(1)) Then SendCMail()
+        End If
+    End Sub
+
+    Private Sub Hang_Up(PB100 As Integer, SerPort As SerialPort)
+        ' Hang-up errors are ignored so the round still moves on.
+        Try
+            SerPort.WriteLine("H")
+            lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " T: H")
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' One box's serial port and call timers: port, TmrJ, TmrCOM, TmrDialing, TmrCallProgress,
+    ''' TmrStar, TmrID, TmrCPC.
+    ''' </summary>
+    Private Function PB100_Parts(PB100 As Integer) As Object()
+        Select Case PB100
+            Case 1
+                Return {SerialPort1, TmrJ1, TmrCOM1, TmrDialing1, TmrCallProgress1, TmrStar1, TmrID1, TmrCPC1}
+            Case 2
+                Return {SerialPort2, TmrJ2, TmrCOM2, TmrDialing2, TmrCallProgress2, TmrStar2, TmrID2, TmrCPC2}
+            Case 3
+                Return {SerialPort3, TmrJ3, TmrCOM3, TmrDialing3, TmrCallProgress3, TmrStar3, TmrID3, TmrCPC3}
+            Case 4
+                Return {SerialPort4, TmrJ4, TmrCOM4, TmrDialing4, TmrCallProgress4, TmrStar4, TmrID4, TmrCPC4}
+            Case 5
+                Return {SerialPort5, TmrJ5, TmrCOM5, TmrDialing5, TmrCallProgress5, TmrStar5, TmrID5, TmrCPC5}
+            Case 6
+                Return {SerialPort6, TmrJ6, TmrCOM6, TmrDialing6, TmrCallProgress6, TmrStar6, TmrID6, TmrCPC6}
+            Case 7
+                Return {SerialPort7, TmrJ7, TmrCOM7, TmrDialing7, TmrCallProgress7, TmrStar7, TmrID7, TmrCPC7}
+            Case 8
+                Return {SerialPort8, TmrJ8, TmrCOM8, TmrDialing8, TmrCallProgress8, TmrStar8, TmrID8, TmrCPC8}
+            Case 9
+                Return {SerialPort9, TmrJ9, TmrCOM9, TmrDialing9, TmrCallProgress9, TmrStar9, TmrID9, TmrCPC9}
+            Case Else
+                Return {SerialPort10, TmrJ10, TmrCOM10, TmrDialing10, TmrCallProgress10, TmrStar10, TmrID10, TmrCPC10}
+        End Select
+    End Function
 #End Region
 End Class

@@ -25,6 +25,24 @@ Partial Public Class Main
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        ' Start values that Load reads before anything else sets them.
+        firstrun = True
+        ReDim phones(27, 0)
+        ReDim PB100Test(9)
+        ReDim PB100List(2, 9)
+        ReDim pollingPointer(1, 0)
+        EmailContent = New StringBuilder
+        ReDim Failures(2, 0)
+        UnitsTable = UnitsSet.Tables.Add("UnitsData")
+        StatusTable = StatusSet.Tables.Add("StatusData")
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -163,5 +181,38 @@ Partial Public Class Main
         ' Stopped first so each tick runs MailCheck only once.
         TmrEmail.Stop()
         MailCheck()
+    End Sub
+
+    ''' <summary>
+    ''' Sends each pending message in Failures again. A sent one is cleared; a failed one counts the
+    ''' try and stays while the count is below the retry limit email(3), else it is dropped.
+    ''' </summary>
+    Private Sub MailCheck()
+        Dim pending As Boolean = False
+        For k As Integer = 0 To Failures.GetLength(1) - 1
+            If String.IsNullOrEmpty(Failures(0, k)) Then Continue For
+            Try
+                Dim SendTo = New MailMessage(email(7), Failures(2, k), "Polling Errors Detected", Failures(0, k))
+                Dim SMTPServer As SmtpClient = New SmtpClient(email(4), CInt(email(5)))
+                Dim b() As Byte = System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(email(8)), additionalEntropy, DataProtectionScope.LocalMachine)
+                SMTPServer.Credentials = New NetworkCredential(email(7), New String(Encoding.Unicode.GetChars(b)))
+                SMTPServer.DeliveryMethod = SmtpDeliveryMethod.Network
+                SMTPServer.EnableSsl = CBool(email(6))
+                SMTPServer.Timeout = 10000
+                SMTPServer.Send(SendTo)
+                lstResults.SelectedIndex = lstResults.Items.Add("Resent failure email to: " & Failures(2, k))
+                Failures(0, k) = String.Empty
+            Catch ex As Exception
+                Failures(1, k) = CInt(Failures(1, k)) + 1
+                If Failures(1, k) < Val(email(3)) Then
+                    lstResults.SelectedIndex = lstResults.Items.Add("Email retry " & Failures(1, k) & " failed: " & ex.Message)
+                    pending = True
+                Else
+                    lstResults.SelectedIndex = lstResults.Items.Add("Email dropped after " & Failures(1, k) & " tries: " & Failures(2, k))
+                    Failures(0, k) = String.Empty
+                End If
+            End Try
+        Next
+        If pending Then TmrEmail.Start()
     End Sub
 End Class

@@ -663,4 +663,180 @@ Partial Public Class Main
         End Select
     End Function
 #End Region
+
+#Region "PB-100 Status-------------------------------------------------------------------------------------------------------"
+    Private Sub TmrCPC1_Tick(sender As Object, e As EventArgs) Handles TmrCPC1.Tick
+        TmrCPC1.Stop()
+        TmrCPC_Routine(1, TmrRecov1)
+    End Sub
+
+    Private Sub TmrCPC2_Tick(sender As Object, e As EventArgs) Handles TmrCPC2.Tick
+        TmrCPC2.Stop()
+        TmrCPC_Routine(2, TmrRecov2)
+    End Sub
+
+    Private Sub TmrCPC3_Tick(sender As Object, e As EventArgs) Handles TmrCPC3.Tick
+        TmrCPC3.Stop()
+        TmrCPC_Routine(3, TmrRecov3)
+    End Sub
+
+    Private Sub TmrCPC4_Tick(sender As Object, e As EventArgs) Handles TmrCPC4.Tick
+        TmrCPC4.Stop()
+        TmrCPC_Routine(4, TmrRecov4)
+    End Sub
+
+    Private Sub TmrCPC5_Tick(sender As Object, e As EventArgs) Handles TmrCPC5.Tick
+        TmrCPC5.Stop()
+        TmrCPC_Routine(5, TmrRecov5)
+    End Sub
+
+    Private Sub TmrCPC6_Tick(sender As Object, e As EventArgs) Handles TmrCPC6.Tick
+        TmrCPC6.Stop()
+        TmrCPC_Routine(6, TmrRecov6)
+    End Sub
+
+    Private Sub TmrCPC7_Tick(sender As Object, e As EventArgs) Handles TmrCPC7.Tick
+        TmrCPC7.Stop()
+        TmrCPC_Routine(7, TmrRecov7)
+    End Sub
+
+    Private Sub TmrCPC8_Tick(sender As Object, e As EventArgs) Handles TmrCPC8.Tick
+        TmrCPC8.Stop()
+        TmrCPC_Routine(8, TmrRecov8)
+    End Sub
+
+    Private Sub TmrCPC9_Tick(sender As Object, e As EventArgs) Handles TmrCPC9.Tick
+        TmrCPC9.Stop()
+        TmrCPC_Routine(9, TmrRecov9)
+    End Sub
+
+    Private Sub TmrCPC10_Tick(sender As Object, e As EventArgs) Handles TmrCPC10.Tick
+        TmrCPC10.Stop()
+        TmrCPC_Routine(10, TmrRecov10)
+    End Sub
+
+    ''' <summary>
+    ''' The pause after a call is over: a box still WORKING is free for the next unit; a box that a
+    ''' caller marked DISABLED starts trying to recover.
+    ''' </summary>
+    Private Sub TmrCPC_Routine(PB100 As Integer, TmrRecov As Timer)
+        If PB100List(0, PB100 - 1) = "WORKING" Then
+            PB100List(0, PB100 - 1) = "ENABLED"
+            PollingCall()
+        ElseIf PB100List(0, PB100 - 1) = "DISABLED" Then
+            TmrRecov.Start()
+        End If
+    End Sub
+
+    Private Sub TmrRecov1_Tick(sender As Object, e As EventArgs) Handles TmrRecov1.Tick
+        TmrRecov1.Stop()
+        TmrRecov_Routine(1, SerialPort1, TmrRecov1)
+    End Sub
+
+    Private Sub TmrRecov2_Tick(sender As Object, e As EventArgs) Handles TmrRecov2.Tick
+        TmrRecov2.Stop()
+        TmrRecov_Routine(2, SerialPort2, TmrRecov2)
+    End Sub
+
+    Private Sub TmrRecov3_Tick(sender As Object, e As EventArgs) Handles TmrRecov3.Tick
+        TmrRecov3.Stop()
+        TmrRecov_Routine(3, SerialPort3, TmrRecov3)
+    End Sub
+
+    Private Sub TmrRecov4_Tick(sender As Object, e As EventArgs) Handles TmrRecov4.Tick
+        TmrRecov4.Stop()
+        TmrRecov_Routine(4, SerialPort4, TmrRecov4)
+    End Sub
+
+    Private Sub TmrRecov5_Tick(sender As Object, e As EventArgs) Handles TmrRecov5.Tick
+        TmrRecov5.Stop()
+        TmrRecov_Routine(5, SerialPort5, TmrRecov5)
+    End Sub
+
+    Private Sub TmrRecov6_Tick(sender As Object, e As EventArgs) Handles TmrRecov6.Tick
+        TmrRecov6.Stop()
+        TmrRecov_Routine(6, SerialPort6, TmrRecov6)
+    End Sub
+
+    Private Sub TmrRecov7_Tick(sender As Object, e As EventArgs) Handles TmrRecov7.Tick
+        TmrRecov7.Stop()
+        TmrRecov_Routine(7, SerialPort7, TmrRecov7)
+    End Sub
+
+    Private Sub TmrRecov8_Tick(sender As Object, e As EventArgs) Handles TmrRecov8.Tick
+        TmrRecov8.Stop()
+        TmrRecov_Routine(8, SerialPort8, TmrRecov8)
+    End Sub
+
+    Private Sub TmrRecov9_Tick(sender As Object, e As EventArgs) Handles TmrRecov9.Tick
+        TmrRecov9.Stop()
+        TmrRecov_Routine(9, SerialPort9, TmrRecov9)
+    End Sub
+
+    Private Sub TmrRecov10_Tick(sender As Object, e As EventArgs) Handles TmrRecov10.Tick
+        TmrRecov10.Stop()
+        TmrRecov_Routine(10, SerialPort10, TmrRecov10)
+    End Sub
+
+    ''' <summary>
+    ''' Asks a disabled box for its model. Any answer enables it again for the round; without one it
+    ''' stays disabled and tries again while polling runs.
+    ''' </summary>
+    Private Sub TmrRecov_Routine(PB100 As Integer, SerPort As SerialPort, TmrRecov As Timer)
+        If Not pollingAct Then Exit Sub
+        Dim response As String
+        Try
+            SerPort.DiscardInBuffer()
+            SerPort.WriteLine("q")
+            lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " T: q")
+            SerPort.ReadTimeout = 500
+            response = SerPort.ReadLine()
+        Catch ex As Exception
+            lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " still DISABLED")
+            TmrRecov.Start()
+            Exit Sub
+        End Try
+        lstResults.SelectedIndex = lstResults.Items.Add("PB100 #" & PB100 & " R: " & response)
+        PB100List(0, PB100 - 1) = "ENABLED"
+        PollingCall()
+    End Sub
+
+    Private Sub TmrUpdatePBStat_Tick(sender As Object, e As EventArgs) Handles TmrUpdatePBStat.Tick
+        ' As Label1 tells: an enabled box's check box is enabled, a disabled one's disabled and a
+        ' working one's checked.
+        Dim boxes() As CheckBox = {CBPB1, CBPB2, CBPB3, CBPB4, CBPB5, CBPB6, CBPB7, CBPB8, CBPB9, CBPB10}
+        For i As Integer = 0 To 9
+            boxes(i).Enabled = PB100List(0, i) <> "DISABLED"
+            boxes(i).Checked = PB100List(0, i) = "WORKING"
+        Next
+    End Sub
+
+    Private Sub DGVStatus_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DGVStatus.CellFormatting
+        ' DGVLoaded is False while the status table is being refilled, so rows are not colored
+        ' partway through the fill.
+        If DGVLoaded = True Then
+            If e.RowIndex >= 0 AndAlso e.RowIndex <= DGVStatus.Rows.Count - 1 Then
+                Dim backcolor As Color = SystemColors.Window
+                Dim forecolor As Color = SystemColors.ControlText
+                If DGVStatus.Rows(e.RowIndex).Cells.Item("Status").Value.ToString = "Testing..." Then
+                    backcolor = Color.Green
+                    forecolor = Color.White
+                ElseIf DGVStatus.Rows(e.RowIndex).Cells.Item("Status").Value.ToString = "Fail" Then
+                    backcolor = Color.Red
+                    forecolor = Color.White
+                End If
+                e.CellStyle.BackColor = backcolor
+                e.CellStyle.ForeColor = forecolor
+            End If
+        End If
+    End Sub
+
+    Private Sub lstResults_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstResults.SelectedIndexChanged
+        ' Every log line sets SelectedIndex, which fires this handler, so the list never keeps
+        ' more than 1000 lines.
+        Do While lstResults.Items.Count > 1000
+            lstResults.Items.RemoveAt(0)
+        Loop
+    End Sub
+#End Region
 End Class

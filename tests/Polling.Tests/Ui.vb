@@ -29,6 +29,7 @@ Public Module Ui
         End Function
     End Class
 
+    ''' <summary>Runs the body on the UI thread, then closes every form it left open.</summary>
     Public Sub Run(body As Action)
         SyncLock work
             If uiThread Is Nothing Then
@@ -44,6 +45,8 @@ Public Module Ui
                              body()
                          Catch ex As Exception
                              failure = ex
+                         Finally
+                             Reset()
                          End Try
                          done.Set()
                      End Sub)

@@ -1,0 +1,108 @@
+''' <summary>
+''' Polling through the real Main form and stand-in PB-100 boxes on /dev/ttyUSB8 and /dev/ttyUSB9.
+''' </summary>
+Public Class PollingTests
+    Private Const Port1 As String = "/dev/ttyUSB8"
+    Private Const Port2 As String = "/dev/ttyUSB9"
+
+    Private Shared Function StatusOf(main As Global.Polling.Main, row As Integer) As String
+        Return CStr(main.DGVStatus.Rows(row).Cells("Status").Value)
+    End Function
+
+    <Fact>
+    Public Sub PollNowPassesTwoUnitsOnTwoBoxes()
+        Using boxes As New Boxes({Boxes.Unit("5551001", "123456", "1001", "normal"), Boxes.Unit("5551002", "123456", "1002", "quiet")}, Port1, Port2)
+            Dim data As String = Files.Prepare({Files.UnitLine("North", "5551001", "123456", "1001"), Files.UnitLine("South", "5551002", "123456", "1002")}, Port1, Port2)
+            Ui.Run(Sub()
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       Assert.Equal({"OK", "OK"}, main.PB100Test.Take(2))
+                       main.DGVUnits.SelectAll()
+                       main.cmdPollNow.PerformClick()
+                       Ui.Pump(Function() main.CBPB1.Checked And main.CBPB2.Checked, 10)
+                       Ui.Pump(Function() main.cmdPollNow.Enabled, 60)
+
+                       Assert.Equal("Polling Complete", main.lblStatus.Text)
+                       Assert.Equal({"Pass", "Pass"}, {StatusOf(main, 0), StatusOf(main, 1)})
+                       Dim success() As String = Files.LogLines(data, "success")
+                       Assert.Equal(3, success.Length)
+                       Assert.Contains(success, Function(l) l.Contains(vbTab & "North" & vbTab & "Pass" & vbTab & "ID Verified"))
+                       Assert.Contains(success, Function(l) l.Contains(vbTab & "South" & vbTab & "Pass" & vbTab & "ID Verified"))
+                       Assert.Contains(main.lstResults.Items.Cast(Of String), Function(l) l = "PB100 #1 T: D5551002" Or l = "PB100 #1 T: D5551001")
+                       Assert.Contains(main.lstResults.Items.Cast(Of String), Function(l) l = "PB100 #2 T: D5551002" Or l = "PB100 #2 T: D5551001")
+                   End Sub)
+        End Using
+    End Sub
+
+
+    <Fact>
+    Public Sub FailuresAreRetriedUpToTheRecallLimitAndLogged()
+        ' The stand-in's unit at 5551005 answers with ID 2005; nothing answers 5559999; 5551003 is busy.
+        Using boxes As New Boxes({Boxes.Unit("5551005", "123456", "2005", "normal"), Boxes.Unit("5551003", "123456", "1003", "busy")}, Port1, Port2)
+            Dim data As String = Files.Prepare({Files.UnitLine("Wrong", "5551005", "123456", "1005"), Files.UnitLine("Silent", "5559999", "123456", "1009"),
+                                                Files.UnitLine("Busy", "5551003", "123456", "1003")}, Port1, Port2, recall:="1", response:="10 sec")
+            Ui.Run(Sub()
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       main.DGVUnits.SelectAll()
+                       main.cmdPollNow.PerformClick()
+                       Ui.Pump(Function() main.cmdPollNow.Enabled, 120)
+
+                       Assert.Equal({"Fail", "Fail", "Fail"}, {StatusOf(main, 0), StatusOf(main, 1), StatusOf(main, 2)})
+                       Dim failures() As String = Files.LogLines(data, "failure").Skip(1).ToArray()
+                       Assert.Equal(6, failures.Length)
+                       For Each unit In {"Wrong", "Silent", "Busy"}
+                           Dim tries() As String = failures.Where(Function(l) l.Contains(vbTab & unit & vbTab & "Fail" & vbTab)).ToArray()
+                           Assert.Equal(2, tries.Length)
+                           Assert.DoesNotContain("Retry No.", tries(0))
+                           Assert.EndsWith(", Retry No. 1", tries(1))
+                       Next
+                       Assert.Contains(failures, Function(l) l.Contains(vbTab & "Wrong" & vbTab) And l.Contains("Wrong ID received: 2005"))
+                       Assert.Contains(failures, Function(l) l.Contains(vbTab & "Silent" & vbTab) And l.Contains("Response timeout"))
+                       Assert.Contains(failures, Function(l) l.Contains(vbTab & "Busy" & vbTab) And l.Contains("Busy signal detected"))
+                       Assert.Single(Files.LogLines(data, "success"))
+                   End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StopEndsTheRoundAndLogsTheUnitItStopped()
+        Using boxes As New Boxes({Boxes.Unit("5551001", "123456", "1001", "normal")}, Port1)
+            Dim data As String = Files.Prepare({Files.UnitLine("Silent", "5559999", "123456", "1009")}, Port1)
+            Ui.Run(Sub()
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       main.cmdPollNow.PerformClick()
+                       Ui.Pump(Function() main.lstResults.Items.Contains("PB100 #1 T: P"), 20)
+                       main.cmdStop.PerformClick()
+
+                       Assert.True(main.cmdRun.Enabled And main.cmdPollNow.Enabled And main.mnuToolsProgram.Enabled)
+                       Assert.False(main.cmdStop.Enabled)
+                       Assert.False(main.pollingAct)
+                       Assert.Equal("Fail", StatusOf(main, 0))
+                       Assert.Contains(Files.LogLines(data, "failure"), Function(l) l.Contains(vbTab & "Silent" & vbTab & "Fail" & vbTab & "Stopped by User"))
+                       Dim calls As Integer = main.lstResults.Items.Count
+                       Ui.Wait(3)
+                       Assert.Equal(calls, main.lstResults.Items.Count)
+                   End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunPollsEveryUnitWhenDueAndShowsTheNextPollTime()
+        Using boxes As New Boxes({Boxes.Unit("5551001", "123456", "1001", "normal"), Boxes.Unit("5551002", "123456", "1002", "normal")}, Port1, Port2)
+            ' Prepare starts the monthly schedule today at 12:00 AM, so the first poll is due at once.
+            Dim data As String = Files.Prepare({Files.UnitLine("North", "5551001", "123456", "1001"), Files.UnitLine("South", "5551002", "123456", "1002")}, Port1, Port2)
+            Ui.Run(Sub()
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       main.cmdRun.PerformClick()
+                       Ui.Pump(Function() main.pollingAct, 10)
+                       Ui.Pump(Function() Not main.pollingAct, 60)
+
+                       Assert.Equal({"Pass", "Pass"}, {StatusOf(main, 0), StatusOf(main, 1)})
+                       Assert.Equal(Date.Today.AddDays(28), main.nextTestDate)
+                       Assert.StartsWith("Next Poll Time: " & FormatDateTime(Date.Today.AddDays(28), DateFormat.LongDate), main.lblStatus.Text)
+                       Assert.True(main.Tmr1Min.Enabled And main.cmdStop.Enabled)
+                       Assert.False(main.cmdRun.Enabled)
+                   End Sub)
+        End Using
+    End Sub
+
+End Class

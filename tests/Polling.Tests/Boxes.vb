@@ -11,15 +11,24 @@ Public Class Boxes
     Public ReadOnly Trace As New Text.StringBuilder
 
     Public Sub New(units() As String, ParamArray ports() As String)
+        Me.New(Nothing, units, ports)
+    End Sub
+
+    ''' <summary>A serial line with nothing on it that answers.</summary>
+    Public Shared Function Silent(port As String) As Boxes
+        Return New Boxes("sleep 3600", {}, {port})
+    End Function
+
+    Private Sub New(program As String, units() As String, ports() As String)
         Dim top As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(top, "stubs"))
             top = Path.GetDirectoryName(top.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Dim box As String = Path.Combine(top, "stubs", "PB100Box", "bin", "Debug", "net48", "PB100Box.exe")
         UnitsFile = Path.Combine(Path.GetTempPath(), "polling-tests", Guid.NewGuid().ToString("N") & "-units.txt")
         File.WriteAllLines(UnitsFile, units)
+        If program Is Nothing Then program = "mono " & Path.Combine(top, "stubs", "PB100Box", "bin", "Debug", "net48", "PB100Box.exe") & " " & UnitsFile
         For Each port As String In ports
-            Dim start As New ProcessStartInfo("socat", "PTY,link=" & port & ",raw,echo=0 EXEC:""mono " & box & " " & UnitsFile & """") With {
+            Dim start As New ProcessStartInfo("socat", "PTY,link=" & port & ",raw,echo=0 EXEC:""" & program & """") With {
                 .UseShellExecute = False, .RedirectStandardError = True}
             Dim line As Process = Process.Start(start)
             AddHandler line.ErrorDataReceived, Sub(sender, e)

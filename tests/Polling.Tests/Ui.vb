@@ -12,6 +12,8 @@ Imports System.Threading
 Public Module Ui
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private uiThread As Thread
+    ''' <summary>An exception that an event handler of the program let through.</summary>
+    Private handlerFailure As Exception
 
     ''' <summary>The texts of the dialogs answered so far, in order.</summary>
     Public ReadOnly Dialogs As New List(Of String)
@@ -41,6 +43,7 @@ Public Module Ui
         Dim failure As Exception = Nothing
         Using done As New ManualResetEventSlim
             work.Add(Sub()
+                         handlerFailure = Nothing
                          Try
                              body()
                          Catch ex As Exception
@@ -48,6 +51,7 @@ Public Module Ui
                          Finally
                              Reset()
                          End Try
+                         If failure Is Nothing Then failure = handlerFailure
                          done.Set()
                      End Sub)
             done.Wait()
@@ -56,6 +60,7 @@ Public Module Ui
     End Sub
 
     Private Sub Serve()
+        AddHandler Application.ThreadException, Sub(sender, e) handlerFailure = If(handlerFailure, e.Exception)
         Dim answerer As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler answerer.Tick, AddressOf Answer
         answerer.Start()

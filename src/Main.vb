@@ -265,7 +265,7 @@ Partial Public Class Main
 
     Private Sub mnuFileViewDataFolder_Click(sender As Object, e As EventArgs) Handles mnuFileViewDataFolder.Click
 
-        Process.Start("explorer.exe", appdata)
+        Process.Start("explorer.exe", """" & appdata & """")
     End Sub
 
     Private Sub mnuFileViewLogFiles_Click(sender As Object, e As EventArgs) Handles mnuFileViewLogFiles.Click

@@ -29,6 +29,11 @@ Public Module Ui
             OnCreateMainForm()
             Return MainForm
         End Function
+
+        Public Function CreateSplash() As Form
+            OnCreateSplashScreen()
+            Return SplashScreen
+        End Function
     End Class
 
     ''' <summary>Runs the body on the UI thread, then closes every form it left open.</summary>
@@ -80,6 +85,13 @@ Public Module Ui
             End If
             Dim reply As String = If(Replies.Count > 0, Replies.Dequeue(), Nothing)
             Dim buttons As List(Of Button) = dialog.Controls.OfType(Of Button).ToList()
+            ' A file dialog: the reply is the file's path, and its type follows the extension.
+            Dim types As ComboBox = dialog.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.Items.Cast(Of Object).Any(Function(i) i.ToString().Contains("(*.")))
+            If types IsNot Nothing AndAlso reply IsNot Nothing Then
+                types.SelectedIndex = types.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString().EndsWith("(*" & Path.GetExtension(reply) & ")"))
+                dialog.Controls.OfType(Of ComboBox).First(Function(c) c IsNot types AndAlso c.GetType() Is GetType(ComboBox)).Text = reply
+                reply = buttons.First(Function(b) b.Text = "Save" Or b.Text = "Open").Text
+            End If
             Dim target As Button = buttons.FirstOrDefault(Function(b) b.Text = reply)
             If target Is Nothing Then
                 Dim input As TextBox = dialog.Controls.OfType(Of TextBox).FirstOrDefault()
@@ -130,6 +142,11 @@ Public Module Ui
         main.Show()
         Application.DoEvents()
         Return main
+    End Function
+
+    ''' <summary>The splash screen as My.Application makes it.</summary>
+    Public Function Splash() As Global.Polling.Splash
+        Return CType(New StartApp().CreateSplash(), Global.Polling.Splash)
     End Function
 
     ''' <summary>Closes every form of the last test and forgets its dialogs.</summary>

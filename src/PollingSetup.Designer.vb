@@ -861,7 +861,7 @@ Partial Class PollingSetup
         'chkSSL
         '
         Me.chkSSL.AutoSize = True
-        Me.chkSSL.Location = New System.Drawing.Point(210, 55)
+        Me.chkSSL.Location = New System.Drawing.Point(210, 84)
         Me.chkSSL.Text = "Use SSL"
         Me.chkSSL.UseVisualStyleBackColor = True
         Me.chkSSL.Name = "chkSSL"

@@ -23,12 +23,12 @@ Public Module Files
     ''' <summary>A new data folder holding the settings and unit files; returns the folder.</summary>
     Public Function Prepare(units As IEnumerable(Of String), Optional port1 As String = "None", Optional port2 As String = "None",
                             Optional recall As String = "1", Optional response As String = "60 sec", Optional email() As String = Nothing,
-                            Optional logType As String = "Month") As String
+                            Optional logType As String = "Month", Optional autoStart As Boolean = False) As String
         Dim data As String = Ui.NewDataFolder()
         Dim folder As String = Ui.AppFolder(data)
         Directory.CreateDirectory(folder)
         Dim sys() As String = {port1, "", recall, "Unit Name", port2, "None", "None", "None", "None", "None", "None", "None", "None", logType, "4"}
-        Dim timing() As String = {"Monthly", "12:00 AM", Date.Today.ToShortDateString, response, "False"}
+        Dim timing() As String = {"Monthly", "12:00 AM", Date.Today.ToShortDateString, response, autoStart.ToString()}
         If email Is Nothing Then email = {"False", "False", "", "", "", "", "False", "", ""}
         File.WriteAllLines(Path.Combine(folder, "E1600polling.sys"),
                            {String.Join(ControlChars.Tab, sys), String.Join(ControlChars.Tab, timing), folder, String.Join(ControlChars.Tab, email)})

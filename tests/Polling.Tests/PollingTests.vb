@@ -105,4 +105,17 @@ Public Class PollingTests
         End Using
     End Sub
 
+
+    <Fact>
+    Public Sub AutoStartRunsScheduledPollingWhenTheProgramOpens()
+        Using boxes As New Boxes({Boxes.Unit("5551001", "123456", "1001", "normal")}, Port1)
+            Dim data As String = Files.Prepare({Files.UnitLine("North", "5551001", "123456", "1001")}, Port1, autoStart:=True)
+            Ui.Run(Sub()
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       Assert.True(main.Tmr1Min.Enabled And main.cmdStop.Enabled)
+                       Ui.Pump(Function() StatusOf(main, 0) = "Pass", 60)
+                   End Sub)
+        End Using
+    End Sub
+
 End Class

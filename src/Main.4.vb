@@ -606,17 +606,13 @@ Partial Public Class Main
         DGVStatus.CurrentCell = DGVStatus(0, StatusTable.Rows.IndexOf(dr))
 
         Dim line As String = tdate & vbTab & ttime & vbTab & dr(0) & vbTab & status & vbTab & reason & vbCrLf
-        Try
-            ' Both files get their header line when new, so LogView finds the pair.
-            For Each logfile As String In {logname & " success.log", logname & " failure.log"}
-                If Not My.Computer.FileSystem.FileExists(logfile) Then
-                    My.Computer.FileSystem.WriteAllText(logfile, "Date" & vbTab & "Time" & vbTab & "Unit Name" & vbTab & "Status" & vbTab & "Description" & vbCrLf, False)
-                End If
-            Next
-            My.Computer.FileSystem.WriteAllText(logname & If(success, " success.log", " failure.log"), line, True)
-        Catch ex As Exception
-            lstResults.SelectedIndex = lstResults.Items.Add("Error writing log file: " & ex.Message)
-        End Try
+        ' Both files get their header line when new, so LogView finds the pair.
+        For Each logfile As String In {logname & " success.log", logname & " failure.log"}
+            If Not My.Computer.FileSystem.FileExists(logfile) Then
+                My.Computer.FileSystem.WriteAllText(logfile, "Date" & vbTab & "Time" & vbTab & "Unit Name" & vbTab & "Status" & vbTab & "Description" & vbCrLf, False)
+            End If
+        Next
+        My.Computer.FileSystem.WriteAllText(logname & If(success, " success.log", " failure.log"), line, True)
 
         ' Concise mail is sent by PollingCall at the end of the round; individual mail goes now.
         If Not success And CBool(email(0)) Then

@@ -59,6 +59,14 @@ Public Class PollingTests
                        Assert.Contains(failures, Function(l) l.Contains(vbTab & "Silent" & vbTab) And l.Contains("Response timeout"))
                        Assert.Contains(failures, Function(l) l.Contains(vbTab & "Busy" & vbTab) And l.Contains("Busy signal detected"))
                        Assert.Single(Files.LogLines(data, "success"))
+
+                       ' The Results grid shows a failed unit in red.
+                       Dim row As Integer = main.DGVStatus.Rows.Cast(Of DataGridViewRow).First(Function(r) Not r.Selected).Index
+                       Dim cell As Drawing.Rectangle = main.DGVStatus.GetCellDisplayRectangle(1, row, False)
+                       Using shot As New Drawing.Bitmap(main.DGVStatus.Width, main.DGVStatus.Height)
+                           main.DGVStatus.DrawToBitmap(shot, New Drawing.Rectangle(0, 0, shot.Width, shot.Height))
+                           Assert.Equal(Drawing.Color.Red.ToArgb(), shot.GetPixel(cell.Right - 3, cell.Top + cell.Height \ 2).ToArgb())
+                       End Using
                    End Sub)
         End Using
     End Sub

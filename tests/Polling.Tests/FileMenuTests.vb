@@ -148,9 +148,7 @@ Public Class FileMenuTests
     <Fact>
     Public Sub ExitIsRefusedDuringPollingAndAsksFirstWhenPollingIsArmedOrMailIsPending()
         Using boxes As New Boxes({Boxes.Unit("5551003", "123456", "1003", "busy")}, Port1)
-            Dim email() As String = {"True", "True", "ops@example.test", "3", "127.0.0.1", MailServer.FreePort().ToString(), "False", "polling@example.test",
-                                     Convert.ToBase64String(Security.Cryptography.ProtectedData.Protect(Text.Encoding.Unicode.GetBytes("secret"), Nothing, Security.Cryptography.DataProtectionScope.LocalMachine))}
-            Dim data As String = Files.Prepare({Files.UnitLine("Busy", "5551003", "123456", "1003")}, Port1, recall:="0", email:=email)
+            Dim data As String = Files.Prepare({Files.UnitLine("Busy", "5551003", "123456", "1003")}, Port1, recall:="0", email:=Files.Email(True, MailServer.FreePort(), "3"))
             Ui.Run(Sub()
                        Dim main As Global.Polling.Main = Ui.Start(data)
                        main.cmdRun.PerformClick()

@@ -36,6 +36,13 @@ Public Module Files
         Return data
     End Function
 
+    ''' <summary>E-mail settings for failure mail to 127.0.0.1, with the password protected as Polling
+    ''' Setup keeps it.</summary>
+    Public Function Email(concise As Boolean, port As Integer, Optional retries As String = "2") As String()
+        Dim password() As Byte = Security.Cryptography.ProtectedData.Protect(Text.Encoding.Unicode.GetBytes("secret"), Nothing, Security.Cryptography.DataProtectionScope.LocalMachine)
+        Return {"True", concise.ToString(), "ops@example.test", retries, "127.0.0.1", port.ToString(), "False", "polling@example.test", Convert.ToBase64String(password)}
+    End Function
+
     ''' <summary>The lines of this month's polling log of the kind given ("success" or "failure").</summary>
     Public Function LogLines(data As String, kind As String, Optional prefix As String = " ") As String()
         Dim name As String = Path.Combine(Ui.AppFolder(data), Date.Now.Year & "-" & Format(Date.Now, "MMM") & prefix & kind & ".log")

@@ -13,12 +13,6 @@ Public Class PollingSetupTests
         Return Global.Polling.My.MyProject.Forms.PollingSetup
     End Function
 
-    ''' <summary>The e-mail settings line, with the password protected as Polling Setup keeps it.</summary>
-    Private Shared Function Email(concise As Boolean, port As Integer, Optional retries As String = "2") As String()
-        Dim password As String = Convert.ToBase64String(ProtectedData.Protect(Text.Encoding.Unicode.GetBytes("secret"), Nothing, DataProtectionScope.LocalMachine))
-        Return {"True", concise.ToString(), "ops@example.test", retries, "127.0.0.1", port.ToString(), "False", "polling@example.test", password}
-    End Function
-
     <Fact>
     Public Sub SaveWritesEverySettingAndMainReadsThemOnItsNextStart()
         Using boxes As New Boxes({}, Port1)
@@ -142,7 +136,7 @@ Public Class PollingSetupTests
     Public Sub APollingRoundMailsItsFailures(concise As Boolean)
         Using boxes As New Boxes({Boxes.Unit("5551003", "123456", "1003", "busy"), Boxes.Unit("5551005", "123456", "2005", "normal")}, Port1), mail As New MailServer()
             Dim data As String = Files.Prepare({Files.UnitLine("Busy", "5551003", "123456", "1003"), Files.UnitLine("Wrong", "5551005", "123456", "1005")},
-                                               Port1, recall:="0", email:=Email(concise, mail.Port))
+                                               Port1, recall:="0", email:=Files.Email(concise, mail.Port))
             Ui.Run(Sub()
                        Dim main As Global.Polling.Main = Ui.Start(data)
                        main.DGVUnits.SelectAll()
@@ -164,7 +158,7 @@ Public Class PollingSetupTests
     Public Sub AFailedSendIsRetriedUntilSentOrDroppedAtTheLimit()
         Dim port As Integer = MailServer.FreePort()
         Using boxes As New Boxes({Boxes.Unit("5551003", "123456", "1003", "busy")}, Port1)
-            Dim data As String = Files.Prepare({Files.UnitLine("Busy", "5551003", "123456", "1003")}, Port1, recall:="0", email:=Email(True, port))
+            Dim data As String = Files.Prepare({Files.UnitLine("Busy", "5551003", "123456", "1003")}, Port1, recall:="0", email:=Files.Email(True, port))
             Ui.Run(Sub()
                        Dim main As Global.Polling.Main = Ui.Start(data)
                        main.TmrEmail.Interval = 1000

@@ -4,7 +4,7 @@
 Public Class AboutAndDiagnosticsTests
 
     <Fact>
-    Public Sub SplashAndAboutShowTitleVersionAndCopyrightYear()
+    Public Sub SplashAndAboutShowTitleVersionAndCopyrightYearAndAboutOpensItsLink()
         Ui.Run(Sub()
                    Dim splash As Global.Polling.Splash = Ui.Splash()
                    splash.Show()
@@ -15,6 +15,11 @@ Public Class AboutAndDiagnosticsTests
                    main.mnuHelpAbout.PerformClick()
                    Dim about As Global.Polling.About = Global.Polling.My.MyProject.Forms.About
                    Assert.Equal({"", "E1600 Polling", "", "Copyright © 2026 Zenvizo Electronics Inc.", "", "Version 1.0.0"}, about.TextBox1.Text.Split({vbCrLf}, StringSplitOptions.None))
+
+                   ' The web link opens the web browser's stand-in, and the program goes on.
+                   GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(about.LnkViking, {New LinkLabelLinkClickedEventArgs(about.LnkViking.Links(0))})
+                   Ui.ExplorerStarted("www.contosodevice.example").Kill()
+                   Assert.True(about.Visible And main.Visible)
                End Sub)
     End Sub
 

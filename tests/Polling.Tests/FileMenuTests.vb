@@ -8,14 +8,6 @@ Public Class FileMenuTests
         Return grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Unit Name").Value))
     End Function
 
-    Private Shared Function CommandLine(p As Process) As String()
-        Try
-            Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0))
-        Catch ex As IOException
-            Return New String() {}
-        End Try
-    End Function
-
     Private Shared Function UnitFile(data As String) As String()
         Return File.ReadAllLines(Path.Combine(Ui.AppFolder(data), "E1600polling.dat"))
     End Function
@@ -132,12 +124,7 @@ Public Class FileMenuTests
         Ui.Run(Sub()
                    Dim main As Global.Polling.Main = Ui.Start(data)
                    main.mnuFileViewDataFolder.PerformClick()
-                   Dim folder As String = data & "\Zenvizo\E1600 Polling"
-                   Dim explorer As Process = Nothing
-                   Ui.Pump(Function()
-                               explorer = Process.GetProcesses().FirstOrDefault(Function(p) CommandLine(p).Contains(folder) AndAlso CommandLine(p).Any(Function(a) a.EndsWith("Explorer.exe")))
-                               Return explorer IsNot Nothing
-                           End Function, 10)
+                   Dim explorer As Process = Ui.ExplorerStarted(data & "\Zenvizo\E1600 Polling")
                    ' The stand-in lists the folder and stays open.
                    Ui.Wait(2)
                    Assert.False(explorer.HasExited)

@@ -118,6 +118,27 @@ Public Module Ui
         Pump(Function() Date.Now > limit, seconds + 5)
     End Sub
 
+    ''' <summary>
+    ''' Waits for the stand-in in stubs/Explorer (Windows Explorer or the web browser) started with
+    ''' the argument given, and returns its process.
+    ''' </summary>
+    Public Function ExplorerStarted(argument As String) As Process
+        Dim found As Process = Nothing
+        Pump(Function()
+                 found = Process.GetProcesses().FirstOrDefault(Function(p) CommandLine(p).Contains(argument) AndAlso CommandLine(p).Any(Function(a) a.EndsWith("Explorer.exe")))
+                 Return found IsNot Nothing
+             End Function, 10)
+        Return found
+    End Function
+
+    Private Function CommandLine(p As Process) As String()
+        Try
+            Return File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0))
+        Catch ex As IOException
+            Return New String() {}
+        End Try
+    End Function
+
     ''' <summary>A new, empty data folder named ProgramData, as the start command gives.</summary>
     Public Function NewDataFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "polling-tests", Guid.NewGuid().ToString("N"), "ProgramData")

@@ -5,7 +5,8 @@
 ' is read at each dial, so several boxes and later calls see what was programmed.
 '
 ' Units file (argument 1): one unit a line, tab-separated: phone number, security code, ID, how
-' the unit answers (normal, quiet, busy or none), then the values programmed into it as NN=value.
+' the unit answers (normal, quiet, busy, none, or stall: the box stalls on the dial to it and
+' sends no K, as a box that stops answering does), then the values programmed into it as NN=value.
 ' Lines starting with # are notes. A number that no line ends with rings unanswered.
 Module Box
     Private unitsFile As String
@@ -71,7 +72,8 @@ Module Box
         End Select
     End Sub
 
-    ''' <summary>Dials: commas are two-second pauses; "K" when done, then the line rings.</summary>
+    ''' <summary>Dials: commas are two-second pauses; "K" when done, then the line rings.
+    ''' A stall unit's dial gets no K.</summary>
     Private Sub Dial(number As String)
         Threading.Thread.Sleep(200 + 2000 * number.Count(Function(c) c = ","c))
         unitLine = -1
@@ -84,6 +86,7 @@ Module Box
                 unit = fields
             End If
         Next
+        If unitLine >= 0 AndAlso unit(3) = "stall" Then Exit Sub
         state = "ringing"
         answerAt = Now.AddSeconds(1)
         beeps = -1

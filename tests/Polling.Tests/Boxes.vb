@@ -45,7 +45,7 @@ Public Class Boxes
         Loop
     End Sub
 
-    ''' <summary>A unit the boxes can call: phone, security code, ID, answer (normal, quiet, busy, none).</summary>
+    ''' <summary>A unit the boxes can call: phone, security code, ID, answer (normal, quiet, busy, none, stall).</summary>
     Public Shared Function Unit(phone As String, code As String, id As String, answer As String) As String
         Return String.Join(ControlChars.Tab, {phone, code, id, answer})
     End Function

@@ -72,6 +72,32 @@ Public Class PollingTests
     End Sub
 
     <Fact>
+    Public Sub ABoxThatLeavesADialUnacknowledgedIsDisabledThenRecoversAndPollsOn()
+        ' The stand-in box stalls on the dial to 5551006 and sends no K.
+        Using boxes As New Boxes({Boxes.Unit("5551006", "123456", "1006", "stall"), Boxes.Unit("5551001", "123456", "1001", "normal")}, Port1)
+            ' Recall limit 0: the stalled unit is not queued again, so the round ends after North.
+            Dim data As String = Files.Prepare({Files.UnitLine("Stalled", "5551006", "123456", "1006"), Files.UnitLine("North", "5551001", "123456", "1001")}, Port1, recall:="0")
+            Ui.Run(Sub()
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       main.DGVUnits.SelectAll()
+                       main.cmdPollNow.PerformClick()
+                       Assert.Equal("Stalled", main.DGVStatus.Rows(0).Cells(0).Value)
+                       Ui.Pump(Function() main.lstResults.Items.Contains("PB100 #1 DISABLED"), 40)
+                       Ui.Pump(Function() Not main.CBPB1.Enabled, 2)
+                       Assert.Contains(Files.LogLines(data, "failure"), Function(l) l.Contains(vbTab & "Stalled" & vbTab & "Fail" & vbTab & "PB100 #1 Dialing REQ timeout"))
+
+                       Ui.Pump(Function() main.cmdPollNow.Enabled, 60)
+                       Dim results As List(Of String) = main.lstResults.Items.Cast(Of String).ToList()
+                       Dim asked As Integer = results.IndexOf("PB100 #1 T: q")
+                       Assert.Equal("PB100 #1 R: PB100", results(asked + 1))
+                       Assert.Contains("PB100 #1 T: D5551001", results.Skip(asked))
+                       Assert.Equal({"Fail", "Pass"}, {StatusOf(main, 0), StatusOf(main, 1)})
+                       Assert.Equal("Polling Complete", main.lblStatus.Text)
+                   End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StopEndsTheRoundAndLogsTheUnitItStopped()
         Using boxes As New Boxes({Boxes.Unit("5551001", "123456", "1001", "normal")}, Port1)
             Dim data As String = Files.Prepare({Files.UnitLine("Silent", "5559999", "123456", "1009")}, Port1)

@@ -25,6 +25,7 @@ Public Class Boxes
             top = Path.GetDirectoryName(top.TrimEnd(Path.DirectorySeparatorChar))
         Loop
         UnitsFile = Path.Combine(Path.GetTempPath(), "polling-tests", Guid.NewGuid().ToString("N") & "-units.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(UnitsFile))
         File.WriteAllLines(UnitsFile, units)
         If program Is Nothing Then program = "mono " & Path.Combine(top, "stubs", "PB100Box", "bin", "Debug", "net48", "PB100Box.exe") & " " & UnitsFile
         For Each port As String In ports

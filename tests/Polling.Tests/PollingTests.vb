@@ -6,7 +6,9 @@ Public Class PollingTests
     Private Const Port2 As String = "/dev/ttyUSB9"
 
     Private Shared Function StatusOf(main As Global.Polling.Main, row As Integer) As String
-        Return CStr(main.DGVStatus.Rows(row).Cells("Status").Value)
+        ' A round's rows are added before their status is set: no row or no status yet reads "".
+        If row >= main.DGVStatus.Rows.Count Then Return String.Empty
+        Return Convert.ToString(main.DGVStatus.Rows(row).Cells("Status").Value)
     End Function
 
     <Fact>

@@ -178,22 +178,25 @@ Public Class LogView
 
         'Failure File Load
         failurename = Main.logpath & "\" & GDyear & "-" & GDmonth & prog & "failure.log"
-        Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser( _
-                failurename)
-            MyReader.SetDelimiters(New String() {strDelimiter})
-            Dim x As Integer = 0
-            While Not MyReader.EndOfData
-                Application.DoEvents()
-                strcurrentRow = MyReader.ReadFields()
-                If x > 0 Then
-                    If strcurrentRow.Length > 5 Then
-                        ReDim Preserve strcurrentRow(4)
+        ' A period can have a success log and no failure log yet; its failure view stays empty.
+        If My.Computer.FileSystem.FileExists(failurename) Then
+            Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser( _
+                    failurename)
+                MyReader.SetDelimiters(New String() {strDelimiter})
+                Dim x As Integer = 0
+                While Not MyReader.EndOfData
+                    Application.DoEvents()
+                    strcurrentRow = MyReader.ReadFields()
+                    If x > 0 Then
+                        If strcurrentRow.Length > 5 Then
+                            ReDim Preserve strcurrentRow(4)
+                        End If
+                        FailureTable.Rows.Add(strcurrentRow)
                     End If
-                    FailureTable.Rows.Add(strcurrentRow)
-                End If
-                x = x + 1
-            End While
-        End Using
+                    x = x + 1
+                End While
+            End Using
+        End If
         DGVFailure.AutoResizeColumn(0, DataGridViewAutoSizeColumnMode.AllCells)
         DGVFailure.AutoResizeColumn(1, DataGridViewAutoSizeColumnMode.AllCells)
         DGVFailure.AutoResizeColumn(2, DataGridViewAutoSizeColumnMode.AllCells)

@@ -101,6 +101,7 @@ Partial Public Class Main
             w.Close() 'File written... and closed...
         Catch ex As Exception
             MessageBox.Show("Error saving settings to file: " & ex.Message)
+            w.Close()
         End Try
 
         'Set grid columns
@@ -225,6 +226,8 @@ Partial Public Class Main
                                 PB100Test(PB100No - 1) = "OLD"
                                 tempstring = NewPorts(0)
                             End If
+                            ' Any other port is closed, so that the next one can be probed.
+                            If Not Init Then SerPort.Close()
                         Catch ex As Exception
                             SerPort.Close()
                         End Try
@@ -252,6 +255,8 @@ Partial Public Class Main
                 ComNote = "Probably found PB100 #" & PB100No.ToString & " on " & tempstring
                 TmrNote.Start()
                 Save_Settings()
+                ' Opens the old box's port again, which the search closed.
+                Open_COM(PB100No, SerPort)
             Else
                 ComNote = "PB-100 not found"
                 TmrNote.Start()
@@ -350,6 +355,8 @@ Partial Public Class Main
                     MessageBox.Show("Error during read: " & ex.Message)
                     err = True
                 End Try
+                ' A line that cannot be read adds no unit.
+                If err = True Then Exit Sub
                 ' Units run along the second dimension because ReDim Preserve can only grow the
                 ' last dimension. Each unit has 28 fields, 0 to 27; a line with more fields fails
                 ' the transfer and stops loading.
@@ -404,9 +411,9 @@ Partial Public Class Main
     Protected Friend Sub Load_Names()
         UnitsTable.Clear()
 
-        ' An empty first unit name is taken to mean there are no units: the grid stays empty and
-        ' both run buttons are disabled.
-        If Not String.IsNullOrEmpty(phones(0, 0)) Then
+        ' A single unit with an empty name is taken to mean there are no units: the grid stays
+        ' empty and both run buttons are disabled.
+        If Not String.IsNullOrEmpty(phones(0, 0)) Or phones.GetLength(1) > 1 Then
             ' Grid columns: 0 name, 1 ID number, 2 phone number, 3 index into phones. The index
             ' keeps the link to the phones column after the grid is sorted.
             Dim rowValues = New Object(3) {}

@@ -190,9 +190,11 @@ Partial Public Class Main
                 SerPort.ReadTimeout = 500
                 ' Exactly three bytes are read, each waiting up to 500 ms. DoEvents lets the form
                 ' and the other units' timers run between bytes, so another unit's Tick handler
-                ' can run in the middle of this loop.
+                ' can run in the middle of this loop. When this box's own call has ended there
+                ' (its TmrCOM stopped by Next_Unit), the poll ends with it.
                 For c As Integer = 0 To 2
                     Application.DoEvents()
+                    If Not TmrCOM.Enabled Then Exit Sub
                     Rarr(c) = SerPort.ReadByte()
                     If c = 1 Then
                         Rs &= Convert.ToString(Rarr(c), 2) & " "

@@ -111,7 +111,8 @@ Partial Public Class Main
 
         Dim Body As String = EmailContent.ToString
         ' The buffer is emptied before sending, so from here on Body is the only copy of the
-        ' report. The catch blocks keep it in Failures for the retry.
+        ' report. The catch blocks keep it in Failures for the retry, or put it back in the buffer
+        ' when the settings cannot be used.
         EmailContent.Clear()
 
         Try
@@ -135,8 +136,8 @@ Partial Public Class Main
             Dim RecipientsList As New StringBuilder
             For Each inex As SmtpFailedRecipientException In ex.InnerExceptions
                 lstResults.SelectedIndex = lstResults.Items.Add("Error " & CInt(inex.StatusCode) & " For " & inex.FailedRecipient)
-                ' Only recipients with status 1006 are queued for a retry.
-                If inex.StatusCode = 1006 Then
+                ' Only recipients whose mailbox is busy or unavailable are queued for a retry.
+                If inex.StatusCode = SmtpStatusCode.MailboxBusy Or inex.StatusCode = SmtpStatusCode.MailboxUnavailable Then
                     If RecipientsList.Length = 0 Then
                         RecipientsList.Append(inex.FailedRecipient)
                     Else
@@ -158,7 +159,7 @@ Partial Public Class Main
             lstResults.SelectedIndex = lstResults.Items.Add("SFRE " & ex.Message)
             lstResults.SelectedIndex = lstResults.Items.Add("Error " & CInt(ex.StatusCode) & " For " & ex.FailedRecipient)
             'Catching this allows you to note the address of the failed recipient and alert the user to incorrect email addresses
-            If ex.StatusCode = 1006 Then
+            If ex.StatusCode = SmtpStatusCode.MailboxBusy Or ex.StatusCode = SmtpStatusCode.MailboxUnavailable Then
                 Failures(0, 0) = Body
                 Failures(1, 0) = 1
                 Failures(2, 0) = ex.FailedRecipient
@@ -174,6 +175,11 @@ Partial Public Class Main
                 lstResults.SelectedIndex = lstResults.Items.Add("Retrying to: " & Failures(2, 0))
                 TmrEmail.Start()
             End If
+        Catch ex As Exception
+            ' A password that cannot be unprotected here, or a Use SSL entry that is not a
+            ' Boolean: the report goes with the next send.
+            lstResults.SelectedIndex = lstResults.Items.Add("E " & ex.Message)
+            EmailContent.Insert(0, Body)
         End Try
     End Sub
 

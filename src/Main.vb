@@ -403,7 +403,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub cmdPollNow_Click(sender As Object, e As EventArgs) Handles cmdPollNow.Click
-        If Not (pollingAct) Then
+        If Not (pollingAct) And DGVUnits.SelectedRows.Count > 0 Then
             pollingAct = True
 
             pollnow = True

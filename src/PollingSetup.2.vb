@@ -15,8 +15,8 @@ Partial Public Class PollingSetup
                 i = i + 1
             Next
             ' Port 1 gets "Auto" but not "None", while ports 2 to 10 get both, so only port 1 must
-            ' always name a port.
-            ReDim Preserve portList(portList.Length)
+            ' always name a port. With no ports found, "Auto" takes the array's one empty slot.
+            If i > 0 Then ReDim Preserve portList(portList.Length)
             portList(portList.Length - 1) = "Auto"
             cmbPort1.Items.AddRange(portList)
             ReDim Preserve portList(portList.Length)

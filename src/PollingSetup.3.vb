@@ -160,6 +160,8 @@ Partial Public Class PollingSetup
                                 ' in case a port that answers "PB100" follows.
                                 ErrPort = PB100Ports(0)
                             End If
+                            ' Any other port is closed, so that the next one can be probed.
+                            If Not Found Then SerPort.Close()
 
                         Catch ex As Exception
                             SerPort.Close()

@@ -68,9 +68,9 @@ Public Class Program
             .Columns(3).Visible = False
         End With
 
-        ' The unit list is treated as empty when the first unit's name is blank. In that case no
-        ' rows are added and CurrentCell is left alone.
-        If Not String.IsNullOrEmpty(Main.phones(0, 0)) Then
+        ' The unit list is treated as empty when it holds one unit whose name is blank. In that
+        ' case no rows are added and CurrentCell is left alone.
+        If Not String.IsNullOrEmpty(Main.phones(0, 0)) Or Main.phones.GetLength(1) > 1 Then
             Dim values(3) As Object
             ' Index holds the unit's column in Main.phones; it is the primary key and the value
             ' queued in programPointer. Blank fields show an error text instead of an empty cell.
@@ -213,6 +213,8 @@ Public Class Program
 
     Private Sub cmdSend_Click(sender As Object, e As EventArgs) Handles cmdSend.Click
         If programAct = False And Main.pollingAct = False Then
+            ' With no unit selected there is nothing to queue.
+            If DGVUnits.SelectedRows.Count = 0 Then Exit Sub
             ' DGVLoaded is False during the refill so CellFormatting skips rows that are still
             ' being added.
             DGVLoaded = False
@@ -261,6 +263,7 @@ Public Class Program
 
     Private Sub cmdSendAll_Click(sender As Object, e As EventArgs) Handles cmdSendAll.Click
         If programAct = False And Main.pollingAct = False Then
+            If DGVUnits.Rows.Count = 0 Then Exit Sub
             DGVLoaded = False
             Dim values(3) As Object
             StatusTable.Clear()
@@ -590,6 +593,8 @@ Public Class Program
                 ' the other two are logged as characters. A status of 12 is logged as "1100".
                 For i As Integer = 0 To 2
                     Application.DoEvents()
+                    ' The watchdog may have ended this unit during DoEvents.
+                    If Not TmrCOM.Enabled Then Exit Sub
                     AsciiValue(i) = Main.SerialPort1.ReadByte 'read a byte
                     If i = 1 Then
                         bytesText = bytesText & Convert.ToString(AsciiValue(i), 2) & " "

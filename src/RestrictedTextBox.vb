@@ -38,7 +38,9 @@ Public Class RestrictedTextBox
         ' Empty text passes because All is true for no characters. A single disallowed character
         ' rejects the whole edit.
         If checkText.All(Function(c) allowedChars.IndexOf(c) > -1) = False Then
-            Dim currentCursorPos As Integer = Me.SelectionStart - 1
+            ' The caret goes back to where the typed or pasted characters began, and never before
+            ' the start of the text, where an assignment to Text leaves it.
+            Dim currentCursorPos As Integer = Math.Max(0, Me.SelectionStart - Math.Max(1, Me.TextLength - lastText.Length))
             Dim cachedLen As Integer = Me.SelectionLength
             ' Assigning Text re-enters this method. The restored text normally passes the check,
             ' and that pass raises TextChanged.

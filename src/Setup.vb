@@ -482,7 +482,8 @@ Public Class Setup
             Exit Sub
         End If
 
-        If Not String.IsNullOrEmpty(EditPhones(0, 0)) Then
+        ' Past the empty placeholder, every unit is listed, one with a blank name too.
+        If EditPhones.GetLength(1) > 1 Or Not NoUnits Then
             Dim UnitDetails(3)
             For j = 0 To EditPhones.GetLength(1) - 1
                 'UnitName

@@ -19,6 +19,14 @@ Public Class Boxes
         Return New Boxes("sleep 3600", {}, {port})
     End Function
 
+    ''' <summary>A serial line with an old PB-100 on it, which answers every command with E.</summary>
+    Public Shared Function Old(port As String) As Boxes
+        Dim script As String = Path.Combine(Path.GetTempPath(), "polling-tests", "old-box.sh")
+        Directory.CreateDirectory(Path.GetDirectoryName(script))
+        File.WriteAllText(script, "while IFS= read -r -d $'\r' c; do printf 'E\r'; done" & vbLf)
+        Return New Boxes("bash " & script, {}, {port})
+    End Function
+
     Private Sub New(program As String, units() As String, ports() As String)
         Dim top As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(top, "stubs"))

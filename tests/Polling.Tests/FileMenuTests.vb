@@ -119,6 +119,21 @@ Public Class FileMenuTests
     End Sub
 
     <Fact>
+    Public Sub ViewLogFilesShowsAPeriodWhoseFailureLogIsMissing()
+        Dim data As String = Files.Prepare({})
+        File.WriteAllLines(Path.Combine(Ui.AppFolder(data), Date.Today.Year & "-" & Format(Date.Today, "MMM") & " success.log"),
+                           {"Date" & vbTab & "Time" & vbTab & "Unit Name" & vbTab & "Status" & vbTab & "Description",
+                            Format(Date.Today, "MM/dd/yyyy") & vbTab & "10:00:00 AM" & vbTab & "North" & vbTab & "Pass" & vbTab & "ID Verified"})
+        Ui.Run(Sub()
+                   Ui.Start(data).mnuFileViewLogFiles.PerformClick()
+                   Dim logs As Global.Polling.LogView = Global.Polling.My.MyProject.Forms.LogView
+                   Assert.Equal("North", Assert.Single(logs.DGVSuccess.Rows.Cast(Of DataGridViewRow)).Cells("Unit").Value)
+                   Assert.Equal(0, logs.DGVFailure.Rows.Count)
+                   Assert.True(logs.BtnAddMonth.Enabled And logs.BtnMinusMonth.Enabled And logs.BtnView.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ViewDataFolderShowsTheFolder()
         Dim data As String = Files.Prepare({})
         Ui.Run(Sub()

@@ -57,3 +57,45 @@ Public Class MailServer
         server.WaitForExit(5000)
     End Sub
 End Class
+
+''' <summary>
+''' An SMTP server on 127.0.0.1 whose every mailbox is busy: it answers each recipient with 450 and
+''' everything else with 250. Dispose stops it.
+''' </summary>
+Public Class BusyMailServer
+    Implements IDisposable
+
+    Private ReadOnly listener As TcpListener
+
+    Public Sub New(port As Integer)
+        listener = New TcpListener(IPAddress.Loopback, port)
+        ' The port was the last mail server's; its closed connections may still hold it.
+        listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
+        listener.Start()
+        Dim serve As New Threading.Thread(
+            Sub()
+                Do
+                    Try
+                        Using client As TcpClient = listener.AcceptTcpClient(), stream As NetworkStream = client.GetStream(),
+                              reader As New StreamReader(stream), writer As New StreamWriter(stream) With {.NewLine = vbCrLf, .AutoFlush = True}
+                            writer.WriteLine("220 busy.test")
+                            Dim line As String = reader.ReadLine()
+                            Do Until line Is Nothing OrElse line.StartsWith("QUIT")
+                                writer.WriteLine(If(line.StartsWith("RCPT"), "450 Mailbox busy", "250 OK"))
+                                line = reader.ReadLine()
+                            Loop
+                            If line IsNot Nothing Then writer.WriteLine("221 Bye")
+                        End Using
+                    Catch ex As IOException
+                    Catch ex As Exception
+                        Exit Do
+                    End Try
+                Loop
+            End Sub) With {.IsBackground = True}
+        serve.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        listener.Stop()
+    End Sub
+End Class

@@ -7,6 +7,7 @@ Imports System.Security.Cryptography
 Public Class PollingSetupTests
     Private Const Port1 As String = "/dev/ttyUSB8"
     Private Const Port2 As String = "/dev/ttyUSB9"
+    Private Const Port3 As String = "/dev/ttyUSB7"
 
     Private Shared Function OpenSetup(main As Global.Polling.Main) As Global.Polling.PollingSetup
         main.mnuToolsPollingsetup.PerformClick()
@@ -83,11 +84,19 @@ Public Class PollingSetupTests
     End Sub
 
     <Fact>
-    Public Sub PortsShowTheBoxStatusAndAutoFindsTheBox()
-        Using boxes As New Boxes({}, Port1), silent As Boxes = Boxes.Silent(Port2)
-            Dim data As String = Files.Prepare({})
+    Public Sub PortsShowTheBoxStatusAndAutoFindsTheBoxPastAnOldOne()
+        ' The old box's line is made last, so the port lists name it first.
+        Using boxes As New Boxes({}, Port1), silent As Boxes = Boxes.Silent(Port2), old As Boxes = Boxes.Old(Port3)
+            Dim data As String = Files.Prepare({}, "Auto")
             Ui.Run(Sub()
-                       Dim setup As Global.Polling.PollingSetup = OpenSetup(Ui.Start(data))
+                       ' PB-100 #1 on Auto: the search at start asks the old box first, then finds the box.
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       Ui.Pump(Function() Ui.Dialogs.Count > 0, 10)
+                       Assert.Equal("Found PB-100 #1 on " & Port1, Ui.Dialogs.Single())
+                       Assert.Contains("PB100 #1 R: E", main.lstResults.Items.Cast(Of String))
+                       Assert.Equal({Port1, "OK"}, {main.sys(0), main.PB100Test(0)})
+
+                       Dim setup As Global.Polling.PollingSetup = OpenSetup(main)
                        setup.cmbPort1.SelectedItem = Port1
                        Assert.Equal("OK", setup.lblPBStat1.Text)
                        setup.cmbPort2.SelectedItem = Port2
@@ -180,6 +189,41 @@ Public Class PollingSetupTests
                            Assert.Contains("PB100 #1 Busy signal detected", Assert.Single(mail.Messages()))
                        End Using
                        Assert.False(main.TmrEmail.Enabled)
+
+                       ' A busy mailbox: the message is retried too, and dropped at the limit.
+                       Using busy As New BusyMailServer(port)
+                           main.cmdPollNow.PerformClick()
+                           Ui.Pump(Function() log().Contains("Error 450 For ops@example.test"), 60)
+                           Ui.Pump(Function() log().Count(Function(l) l = "Email dropped after 2 tries: ops@example.test") = 2, 30)
+                       End Using
+                   End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AReportThatItsPasswordCannotSendIsKeptForTheNextSend()
+        Using boxes As New Boxes({Boxes.Unit("5551003", "123456", "1003", "busy")}, Port1), mail As New MailServer()
+            ' Settings brought from another machine: its protected password cannot be read here.
+            Dim email() As String = Files.Email(False, mail.Port)
+            email(8) = Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("protected elsewhere"))
+            Dim data As String = Files.Prepare({Files.UnitLine("Busy", "5551003", "123456", "1003")}, Port1, recall:="0", email:=email)
+            Ui.Run(Sub()
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       main.cmdPollNow.PerformClick()
+                       Ui.Pump(Function() main.cmdPollNow.Enabled, 60)
+                       Assert.Empty(mail.Messages())
+
+                       ' The password is set again; the next failure's mail carries both reports.
+                       Dim setup As Global.Polling.PollingSetup = OpenSetup(main)
+                       setup.TabControl1.SelectedTab = setup.TabPage3
+                       Ui.Replies.Enqueue("secret")
+                       setup.btnPassword.PerformClick()
+                       Ui.Replies.Enqueue("Skip Test")
+                       setup.cmdSave.PerformClick()
+                       setup.cmdClose.PerformClick()
+                       main.cmdPollNow.PerformClick()
+                       Ui.Pump(Function() mail.Messages().Length > 0, 60)
+                       Assert.Equal(2, Assert.Single(mail.Messages()).Split({"PB100 #1 Busy signal detected"}, StringSplitOptions.None).Length - 1)
                    End Sub)
         End Using
     End Sub

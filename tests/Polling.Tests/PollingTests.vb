@@ -100,11 +100,42 @@ Public Class PollingTests
     End Sub
 
     <Fact>
-    Public Sub StopEndsTheRoundAndLogsTheUnitItStopped()
+    Public Sub ResponseTimeoutDuringAStatusReadEndsTheCallOnce()
+        Using boxes As New Boxes({Boxes.Unit("5551003", "123456", "1003", "busy")}, Port1)
+            Dim data As String = Files.Prepare({Files.UnitLine("Busy", "5551003", "123456", "1003")}, Port1, recall:="0")
+            Ui.Run(Sub()
+                       Dim main As Global.Polling.Main = Ui.Start(data)
+                       ' The response time runs out while the box's first status is being read.
+                       AddHandler main.lstResults.SelectedIndexChanged,
+                           Sub(sender, e)
+                               If main.TmrCOM1.Interval > 1 AndAlso CStr(main.lstResults.SelectedItem) = "PB100 #1 T: P" Then
+                                   main.TmrCOM1.Stop()
+                                   main.TmrCOM1.Interval = 1
+                                   main.TmrCOM1.Start()
+                                   Threading.Thread.Sleep(50)
+                               End If
+                           End Sub
+                       main.cmdPollNow.PerformClick()
+                       Ui.Pump(Function() main.cmdPollNow.Enabled, 60)
+
+                       Assert.Equal(1, main.TmrCOM1.Interval)
+                       Assert.EndsWith(vbTab & "Busy" & vbTab & "Fail" & vbTab & "PB100 #1 Response timeout", Assert.Single(Files.LogLines(data, "failure").Skip(1)))
+                   End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PollNowAsksForASelectionAndStopEndsTheRoundAndLogsTheUnitItStopped()
         Using boxes As New Boxes({Boxes.Unit("5551001", "123456", "1001", "normal")}, Port1)
             Dim data As String = Files.Prepare({Files.UnitLine("Silent", "5559999", "123456", "1009")}, Port1)
             Ui.Run(Sub()
                        Dim main As Global.Polling.Main = Ui.Start(data)
+                       main.DGVUnits.ClearSelection()
+                       main.cmdPollNow.PerformClick()
+                       Assert.Equal("Select units to poll from the list", main.lblStatus.Text)
+                       Assert.False(main.pollingAct Or main.cmdStop.Enabled)
+
+                       main.DGVUnits.Rows(0).Selected = True
                        main.cmdPollNow.PerformClick()
                        Ui.Pump(Function() main.lstResults.Items.Contains("PB100 #1 T: P"), 20)
                        main.cmdStop.PerformClick()

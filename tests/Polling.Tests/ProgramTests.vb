@@ -74,6 +74,51 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub WatchdogTimeoutDuringAStatusReadEndsTheUnitOnce()
+        Using boxes As New Boxes({Boxes.Unit("5551003", "123456", "1003", "busy")}, Port1)
+            Dim data As String = Files.Prepare({Files.UnitLine("Busy", "5551003", "123456", "1003")}, Port1, recall:="0")
+            Ui.Run(Sub()
+                       Dim program As Global.Polling.Program = OpenProgram(Ui.Start(data))
+                       ' The watchdog runs out while the box's first status is being read.
+                       AddHandler program.lstResults.SelectedIndexChanged,
+                           Sub(sender, e)
+                               If program.TmrCOM.Interval > 1 AndAlso CStr(program.lstResults.SelectedItem) = "T: P" Then
+                                   program.TmrCOM.Stop()
+                                   program.TmrCOM.Interval = 1
+                                   program.TmrCOM.Start()
+                                   Threading.Thread.Sleep(50)
+                               End If
+                           End Sub
+                       program.cmdSendAll.PerformClick()
+                       Ui.Pump(Function() program.lblStatus.Text = "Complete", 60)
+                       Ui.Wait(1)
+
+                       Assert.Equal(1, program.TmrCOM.Interval)
+                       Assert.EndsWith(vbTab & "Busy" & vbTab & "Fail" & vbTab & "Response Timeout; Entering Security Code", Assert.Single(Files.LogLines(data, "failure", " P").Skip(1)))
+                   End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendWithNoUnitSelectedAndSendAllWithNoUnitsStartNothing()
+        Using boxes As New Boxes({}, Port1)
+            Dim data As String = Files.Prepare({Files.UnitLine("North", "5551001", "123456", "1001")}, Port1)
+            Ui.Run(Sub()
+                       Dim program As Global.Polling.Program = OpenProgram(Ui.Start(data))
+                       program.DGVUnits.ClearSelection()
+                       program.cmdSend.PerformClick()
+                       Assert.False(program.cmdStop.Enabled)
+                       program.cmdClose.PerformClick()
+
+                       program = OpenProgram(Ui.Start(Files.Prepare({}, Port1)))
+                       program.cmdSendAll.PerformClick()
+                       Assert.False(program.cmdStop.Enabled)
+                       Assert.DoesNotContain("T: J", program.lstResults.Items.Cast(Of String))
+                   End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SendFilterSendsOnlyTheTickedPhasesAndThePendingSecurityCode()
         Using boxes As New Boxes({Boxes.Unit("5551001", "123456", "1001", "normal")}, Port1)
             Dim data As String = Files.Prepare({Files.UnitLine("North", "5551001", "123456", "1001", "", "5554004", "5555005")}, Port1)

@@ -124,4 +124,25 @@ Public Class UnitSetupTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AListWhoseFirstNameIsBlankShowsEveryUnitAndANameTheBoxRefusesLeavesTheFormWorking()
+        Dim data As String = Files.Prepare({Files.UnitLine("", "5551001", "123456", "1001"), Files.UnitLine("Café", "5551002", "123456", "1002")})
+        Ui.Run(Sub()
+                   Dim main As Global.Polling.Main = Ui.Start(data)
+                   Assert.Equal({"(Error - Name Blank)", "Café"}, main.DGVUnits.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Unit Name").Value)))
+                   Assert.True(main.cmdPollNow.Enabled)
+
+                   Dim setup As Global.Polling.Setup = OpenSetup(main)
+                   Assert.Equal(2, setup.DGVUnits.Rows.Count)
+                   Assert.True(setup.cmdViewErrors.Enabled)
+                   ' The name box takes no accented letter; the unit's other fields still show.
+                   setup.DGVUnits.CurrentCell = setup.DGVUnits(0, 1)
+                   Assert.Equal("5551002", setup.txtPhoneNo.Text)
+                   Click(setup.cmdClose)
+
+                   main.mnuToolsProgram.PerformClick()
+                   Assert.Equal(2, Global.Polling.My.MyProject.Forms.Program.DGVUnits.Rows.Count)
+               End Sub)
+    End Sub
+
 End Class

@@ -36,8 +36,9 @@ Public Class RestrictedTextBox
             checkText = checkText.ToLower()
         End If
         ' Empty text passes because All is true for no characters. A single disallowed character
-        ' rejects the whole edit.
-        If checkText.All(Function(c) allowedChars.IndexOf(c) > -1) = False Then
+        ' rejects the whole edit. Only the user's edits, in the focused box, are refused: text that
+        ' the program puts in, such as a unit read from its file, is kept as it is.
+        If Me.Focused And checkText.All(Function(c) allowedChars.IndexOf(c) > -1) = False Then
             ' The caret goes back to where the typed or pasted characters began, and never before
             ' the start of the text, where an assignment to Text leaves it.
             Dim currentCursorPos As Integer = Math.Max(0, Me.SelectionStart - Math.Max(1, Me.TextLength - lastText.Length))

@@ -125,8 +125,8 @@ Public Class UnitSetupTests
     End Sub
 
     <Fact>
-    Public Sub AListWhoseFirstNameIsBlankShowsEveryUnitAndANameTheBoxRefusesLeavesTheFormWorking()
-        Dim data As String = Files.Prepare({Files.UnitLine("", "5551001", "123456", "1001"), Files.UnitLine("Café", "5551002", "123456", "1002")})
+    Public Sub AListWhoseFirstNameIsBlankShowsEveryUnitAndFieldsTheBoxesRefuseAreKept()
+        Dim data As String = Files.Prepare({Files.UnitLine("", "5551001", "123456", "1001"), Files.UnitLine("Café", "555-1002", "123456", "1002")})
         Ui.Run(Sub()
                    Dim main As Global.Polling.Main = Ui.Start(data)
                    Assert.Equal({"(Error - Name Blank)", "Café"}, main.DGVUnits.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Unit Name").Value)))
@@ -135,9 +135,11 @@ Public Class UnitSetupTests
                    Dim setup As Global.Polling.Setup = OpenSetup(main)
                    Assert.Equal(2, setup.DGVUnits.Rows.Count)
                    Assert.True(setup.cmdViewErrors.Enabled)
-                   ' The name box takes no accented letter; the unit's other fields still show.
+                   ' A user cannot type an accented letter or a dash into these boxes; the unit's own are shown and kept.
                    setup.DGVUnits.CurrentCell = setup.DGVUnits(0, 1)
-                   Assert.Equal("5551002", setup.txtPhoneNo.Text)
+                   Assert.Equal({"Café", "555-1002", "1002"}, {setup.txtName.Text, setup.txtPhoneNo.Text, setup.txtID1.Text})
+                   Click(setup.cmdSave)
+                   Assert.Equal({"Café", "555-1002"}, Units(data)(1).Take(2))
                    Click(setup.cmdClose)
 
                    main.mnuToolsProgram.PerformClick()

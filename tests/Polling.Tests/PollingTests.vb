@@ -106,15 +106,7 @@ Public Class PollingTests
             Ui.Run(Sub()
                        Dim main As Global.Polling.Main = Ui.Start(data)
                        ' The response time runs out while the box's first status is being read.
-                       AddHandler main.lstResults.SelectedIndexChanged,
-                           Sub(sender, e)
-                               If main.TmrCOM1.Interval > 1 AndAlso CStr(main.lstResults.SelectedItem) = "PB100 #1 T: P" Then
-                                   main.TmrCOM1.Stop()
-                                   main.TmrCOM1.Interval = 1
-                                   main.TmrCOM1.Start()
-                                   Threading.Thread.Sleep(50)
-                               End If
-                           End Sub
+                       Ui.ExpireWhenLogged(main.lstResults, "PB100 #1 T: P", main.TmrCOM1)
                        main.cmdPollNow.PerformClick()
                        Ui.Pump(Function() main.cmdPollNow.Enabled, 60)
 

@@ -80,15 +80,7 @@ Public Class ProgramTests
             Ui.Run(Sub()
                        Dim program As Global.Polling.Program = OpenProgram(Ui.Start(data))
                        ' The watchdog runs out while the box's first status is being read.
-                       AddHandler program.lstResults.SelectedIndexChanged,
-                           Sub(sender, e)
-                               If program.TmrCOM.Interval > 1 AndAlso CStr(program.lstResults.SelectedItem) = "T: P" Then
-                                   program.TmrCOM.Stop()
-                                   program.TmrCOM.Interval = 1
-                                   program.TmrCOM.Start()
-                                   Threading.Thread.Sleep(50)
-                               End If
-                           End Sub
+                       Ui.ExpireWhenLogged(program.lstResults, "T: P", program.TmrCOM)
                        program.cmdSendAll.PerformClick()
                        Ui.Pump(Function() program.lblStatus.Text = "Complete", 60)
                        Ui.Wait(1)

@@ -139,6 +139,22 @@ Public Module Ui
         End Try
     End Function
 
+    ''' <summary>
+    ''' Makes the timer tick at the next message pump once the log first shows the line, as when a
+    ''' response time runs out at that moment.
+    ''' </summary>
+    Public Sub ExpireWhenLogged(log As ListBox, line As String, timer As System.Windows.Forms.Timer)
+        AddHandler log.SelectedIndexChanged,
+            Sub(sender, e)
+                If timer.Interval > 1 AndAlso CStr(log.SelectedItem) = line Then
+                    timer.Stop()
+                    timer.Interval = 1
+                    timer.Start()
+                    Thread.Sleep(50)
+                End If
+            End Sub
+    End Sub
+
     ''' <summary>A new, empty data folder named ProgramData, as the start command gives.</summary>
     Public Function NewDataFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "polling-tests", Guid.NewGuid().ToString("N"), "ProgramData")

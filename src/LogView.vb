@@ -84,8 +84,8 @@ Public Class LogView
         BtnMinusMonth.Enabled = False
         BtnView.Enabled = False
 
-        logyear = Format(LogDate, "yyyy").ToString
-        logmonth = Format(LogDate, "MMM").ToString
+        logyear = Format(LogDate, "yyyy")
+        logmonth = Format(LogDate, "MMM")
         ' In weekly mode the middle part is the week number counted from Sunday, so week 5 gives
         ' "yyyy-5 success.log".
         logweek = DatePart("ww", LogDate, vbSunday, vbFirstJan1).ToString
@@ -105,7 +105,7 @@ Public Class LogView
                 ' The timer stays stopped until a period with a success log is loaded.
                 SuccessTable.Clear()
                 FailureTable.Clear()
-                TextBox1.Text = "No Log files for " & Format(LogDate, "MMMM").ToString & " " & logyear
+                TextBox1.Text = "No Log files for " & Format(LogDate, "MMMM") & " " & logyear
                 TmrUpdate.Stop()
                 BtnAddMonth.Enabled = True
                 BtnMinusMonth.Enabled = True
@@ -134,7 +134,7 @@ Public Class LogView
         successname = Main.logpath & "\" & GDyear & "-" & GDmonth & prog & "success.log"
 
         If Main.sys(13) = "Month" Then
-            TextBox1.Text = "Log files for: " & Format(LogDate, "MMMM").ToString & " " & GDyear
+            TextBox1.Text = "Log files for: " & Format(LogDate, "MMMM") & " " & GDyear
         Else
             TextBox1.Text = "Log files for: Week #" & DatePart("ww", LogDate, vbSunday, vbFirstJan1).ToString & " " & GDyear
         End If

@@ -402,18 +402,18 @@ Partial Public Class Main
         If PB100List(2, PB100 - 1) > 0 Then Raw(2) += "Retry No. " & PB100List(2, PB100 - 1)
 
         'Access and append StatusTable
-        Dim StatursTableRow As DataRow
-        Dim StatursTableRowIndex As Integer
+        Dim StatusTableRow As DataRow
+        Dim StatusTableRowIndex As Integer
         ' Rows.Find needs a primary key on StatusTable matching the phones index held in Raw(3).
         ' If no row has that key it returns Nothing, and the ItemArray assignment below throws.
-        StatursTableRow = StatusTable.Rows.Find(Raw(3))
-        StatursTableRowIndex = StatusTable.Rows.IndexOf(StatursTableRow)
+        StatusTableRow = StatusTable.Rows.Find(Raw(3))
+        StatusTableRowIndex = StatusTable.Rows.IndexOf(StatusTableRow)
         ' ItemArray replaces all four columns at once, so the status text and any earlier retry
         ' note are overwritten on every dial.
-        StatursTableRow.ItemArray = Raw
+        StatusTableRow.ItemArray = Raw
         ' The table row index is used as the grid row index, which holds only while the grid shows
         ' the table in its own row order.
-        Me.DGVStatus.CurrentCell = Me.DGVStatus.Item(0, StatursTableRowIndex)
+        Me.DGVStatus.CurrentCell = Me.DGVStatus.Item(0, StatusTableRowIndex)
 
         Try
             SerPort.WriteLine("D*")
@@ -585,11 +585,11 @@ Partial Public Class Main
     ''' </summary>
     Private Sub Log_Unit(ByVal success As Boolean, ByVal reason As String, ByVal unit As Integer, ByVal retry As Integer)
         Dim td = Now
-        Dim tdate As String = Format(td, "MM/dd/yyyy").ToString
-        Dim ttime As String = Format(td, "hh:mm:ss tt").ToString
+        Dim tdate As String = Format(td, "MM/dd/yyyy")
+        Dim ttime As String = Format(td, "hh:mm:ss tt")
         ' The file names that LogView reads: "yyyy-MMM success.log", or the week number when sys(13)
         ' is not "Month".
-        Dim logname As String = logpath & "\" & td.Year.ToString & "-" & Format(td, "MMM").ToString
+        Dim logname As String = logpath & "\" & td.Year.ToString & "-" & Format(td, "MMM")
         If sys(13) <> "Month" Then logname = logpath & "\" & td.Year.ToString & "-" & DatePart("ww", td, vbSunday, vbFirstJan1).ToString
         Dim status As String = "Fail"
         If success Then status = "Pass"

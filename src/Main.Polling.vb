@@ -116,7 +116,7 @@ Partial Public Class Main
         End If
         ' The round ends only when the queue is empty and no box is still WORKING. While any box
         ' is mid-call, the round stays open even with nothing left to dial.
-        If CBool(String.IsNullOrEmpty(pollingPointer(0, 0))) And PB100List(0, 0) <> "WORKING" _
+        If String.IsNullOrEmpty(pollingPointer(0, 0)) And PB100List(0, 0) <> "WORKING" _
             And PB100List(0, 1) <> "WORKING" _
             And PB100List(0, 2) <> "WORKING" _
             And PB100List(0, 3) <> "WORKING" _

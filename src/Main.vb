@@ -337,7 +337,7 @@ Partial Public Class Main
     Private Sub cmdRun_Click(sender As Object, e As EventArgs) Handles cmdRun.Click
         ' Calc_TestTime takes the start date from timing(2), the frequency from timing(0) and the
         ' time of day from timing(1), and sets nextTestDate, which the status label then shows.
-        Calc_TestTime(FormatDateTime(CDate(timing(2)), DateFormat.ShortDate), CStr(timing(0)), FormatDateTime(CDate(timing(1)), DateFormat.ShortTime), 0)
+        Calc_TestTime(FormatDateTime(CDate(timing(2)), DateFormat.ShortDate), timing(0), FormatDateTime(CDate(timing(1)), DateFormat.ShortTime), 0)
 
         lblStatus.Text = "Next Poll Time: " & FormatDateTime(nextTestDate, DateFormat.LongDate).ToString & " " & FormatDateTime(nextTestDate, DateFormat.LongTime).ToString
 

@@ -475,7 +475,7 @@ Partial Public Class PollingSetup
             Exit Sub
         End If
 
-        Dim tmpport As Integer = CInt(-1)    'check SMTP port
+        Dim tmpport As Integer = -1    'check SMTP port
         If Not Integer.TryParse(cmbSMTPPort.Text, tmpport) Then
             MsgBox("Port must be a number between 2 and 65535.", , "Error")
             cmbSMTPPort.Focus()

@@ -1243,8 +1243,7 @@ SkipStringtosend:
                     ' Security level mapping: "Auto" becomes "00", "1" to "9" become "01" to "09",
                     ' and blank becomes "00". Any other text is sent as is.
                     If Not String.IsNullOrEmpty(Main.phones(23, programPointer(0, 0))) Then
-                        Dim slvl As String = Main.phones(23, programPointer(0, 0))
-                        Select Case slvl
+                        Select Case Main.phones(23, programPointer(0, 0))
                             Case "Auto"
                                 securitylevel = "00"
                             Case "1"
@@ -1273,9 +1272,8 @@ SkipStringtosend:
                     End If
                     Dim maxringertime As String
                     If Not String.IsNullOrEmpty(Main.phones(24, programPointer(0, 0))) Then
-                        Dim mrt As String = Main.phones(24, programPointer(0, 0))
                         ' "Cont" and blank both send "0". Any other text passes through unchanged.
-                        If mrt = "Cont" Then
+                        If Main.phones(24, programPointer(0, 0)) = "Cont" Then
                             maxringertime = "0"
                         Else
                             maxringertime = Main.phones(24, programPointer(0, 0))
@@ -1286,19 +1284,17 @@ SkipStringtosend:
 
                     'Something Weird Going On With This
                     Dim voiceannouncer As String
-                    Dim alovg As String = Main.phones(25, programPointer(0, 0))
                     ' Only the exact text "Disabled" sends "1". Blank or any other value sends
                     ' "2".
-                    If alovg = "Disabled" Then
+                    If Main.phones(25, programPointer(0, 0)) = "Disabled" Then
                         voiceannouncer = "1" 'don't ask questions its backwards
                     Else
                         voiceannouncer = "2"
                     End If
 
                     Dim wavedetector As String
-                    Dim ambient As String = Main.phones(19, programPointer(0, 0))
                     ' Only "Enabled" sends "2". Anything else, blank included, sends "1".
-                    If ambient = "Enabled" Then
+                    If Main.phones(19, programPointer(0, 0)) = "Enabled" Then
                         wavedetector = "2"
                     Else
                         wavedetector = "1"
@@ -1307,8 +1303,7 @@ SkipStringtosend:
                     Dim desiredrings As String
                     ' "Disabled" and blank both send "0". Any other text passes through unchanged.
                     If Not String.IsNullOrEmpty(Main.phones(22, programPointer(0, 0))) Then
-                        Dim ra As String = Main.phones(22, programPointer(0, 0))
-                        If ra = "Disabled" Then
+                        If Main.phones(22, programPointer(0, 0)) = "Disabled" Then
                             desiredrings = "0"
                         Else
                             desiredrings = Main.phones(22, programPointer(0, 0))
@@ -1394,35 +1389,34 @@ SkipStringtosend:
 
                         End Select
 
-                        Dim scimedressing As String
+                        Dim silencetimeout As String
                         Select Case Main.phones(17, programPointer(0, 0))
                             Case "10 sec"
-                                scimedressing = "1"
+                                silencetimeout = "1"
                             Case "20 sec"
-                                scimedressing = "2"
+                                silencetimeout = "2"
                             Case "30 sec"
-                                scimedressing = "3"
+                                silencetimeout = "3"
                             Case "50 sec"
-                                scimedressing = "5"
+                                silencetimeout = "5"
                             Case "60 sec"
-                                scimedressing = "6"
+                                silencetimeout = "6"
                             Case "70 sec"
-                                scimedressing = "7"
+                                silencetimeout = "7"
                             Case "80 sec"
-                                scimedressing = "8"
+                                silencetimeout = "8"
                             Case "90 sec"
-                                scimedressing = "9"
+                                silencetimeout = "9"
                             Case "Disabled"
-                                scimedressing = "0"
+                                silencetimeout = "0"
                             Case Else
-                                scimedressing = "4"
+                                silencetimeout = "4"
 
                         End Select
 
                         Dim touchtone As String
                         If Not String.IsNullOrEmpty(Main.phones(18, programPointer(0, 0))) Then
-                            Dim bmp As String = Main.phones(18, programPointer(0, 0))
-                            If bmp = "Disabled" Then
+                            If Main.phones(18, programPointer(0, 0)) = "Disabled" Then
                                 touchtone = "0"
                             Else
                                 touchtone = Main.phones(18, programPointer(0, 0))
@@ -1433,16 +1427,14 @@ SkipStringtosend:
                         End If
 
                         Dim midi As String
-                        Dim midia As String = Main.phones(20, programPointer(0, 0))
-                        If midia = "Enabled" Then
+                        If Main.phones(20, programPointer(0, 0)) = "Enabled" Then
                             midi = "2"
                         Else
                             midi = "1"
                         End If
 
                         Dim pulsespersecond As String
-                        Dim ppspps As String = Main.phones(21, programPointer(0, 0))
-                        If ppspps = "20 PPS" Then
+                        If Main.phones(21, programPointer(0, 0)) = "20 PPS" Then
                             pulsespersecond = "2"
                         Else
                             pulsespersecond = "1"
@@ -1451,7 +1443,7 @@ SkipStringtosend:
                         ' Six fields with no separators; only touchtone can be longer than one
                         ' character. ".5 sec", "2 min", "30 sec", touchtone "25", "Enabled" and a
                         ' rate other than "20 PPS" give "D5232521#18".
-                        stringtosend = "D" & senddelay & newalarmtime & scimedressing & touchtone & midi & pulsespersecond & "#18"
+                        stringtosend = "D" & senddelay & newalarmtime & silencetimeout & touchtone & midi & pulsespersecond & "#18"
                         Main.SerialPort1.WriteLine(stringtosend)
                         lstResults.SelectedIndex = lstResults.Items.Add("T: " & stringtosend)
                         If TmrCOM.Enabled = True Then
@@ -1503,8 +1495,8 @@ SkipStringtosend:
                     Try
                         ' The ID escapes only "*" and "#". Commas and "P" go through unchanged,
                         ' unlike in the phone numbers.
-                        Dim charrep As String = Main.phones(3, programPointer(0, 0)).Replace("*", "**").Replace("#", "*#")
-                        stringtosend = "D" & charrep & "#20"
+                        Dim filter As String = Main.phones(3, programPointer(0, 0)).Replace("*", "**").Replace("#", "*#")
+                        stringtosend = "D" & filter & "#20"
                         Main.SerialPort1.WriteLine(stringtosend)
                         lstResults.SelectedIndex = lstResults.Items.Add("T: " & stringtosend)
                         If TmrCOM.Enabled = True Then
@@ -1529,8 +1521,8 @@ SkipStringtosend:
                 If SendFilterList(14) = True Then
                     Try
                         ' Same escaping as the ID: only "*" and "#" are changed.
-                        Dim slave As String = Main.phones(4, programPointer(0, 0)).Replace("*", "**").Replace("#", "*#")
-                        stringtosend = "D" & slave & "#21"
+                        Dim filter As String = Main.phones(4, programPointer(0, 0)).Replace("*", "**").Replace("#", "*#")
+                        stringtosend = "D" & filter & "#21"
                         Main.SerialPort1.WriteLine(stringtosend)
                         lstResults.SelectedIndex = lstResults.Items.Add("T: " & stringtosend)
                         If TmrCOM.Enabled = True Then
@@ -1657,11 +1649,11 @@ SkipStringtosend:
         TmrDialing.Stop()
         TmrPhase.Stop()
         Dim td = Now
-        Dim tdate As String = Format(td, "MM/dd/yyyy").ToString
-        Dim ttime As String = Format(td, "hh:mm:ss tt").ToString
+        Dim tdate As String = Format(td, "MM/dd/yyyy")
+        Dim ttime As String = Format(td, "hh:mm:ss tt")
         ' "MMM" gives the current culture's month abbreviation, so monthly file names depend on
         ' the machine's language settings.
-        Dim tc As String = Format(td, "MMM").ToString
+        Dim tc As String = Format(td, "MMM")
         ' Week number, with weeks starting on Sunday and week 1 being the week that contains
         ' January 1. It is not zero-padded, so the files sort as text with week "10" before week
         ' "2".

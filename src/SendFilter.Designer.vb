@@ -32,7 +32,7 @@ Partial Class SendFilter
         Me.cmdClearAll = New System.Windows.Forms.Button()
         Me.cmdSelectAll = New System.Windows.Forms.Button()
         Me.cmdClose = New System.Windows.Forms.Button()
-        Me.GrofraButton2 = New System.Windows.Forms.GroupBox()
+        Me.fraButton2 = New System.Windows.Forms.GroupBox()
         Me.chkPhone8 = New System.Windows.Forms.CheckBox()
         Me.chkPhone7 = New System.Windows.Forms.CheckBox()
         Me.chkPhone6 = New System.Windows.Forms.CheckBox()
@@ -58,7 +58,7 @@ Partial Class SendFilter
         Me.chkTalkListen = New System.Windows.Forms.CheckBox()
         Me.chkReset = New System.Windows.Forms.CheckBox()
         Me.fraPhoneNumbers.SuspendLayout()
-        Me.GrofraButton2.SuspendLayout()
+        Me.fraButton2.SuspendLayout()
         Me.fraUnitInfo.SuspendLayout()
         Me.fraCentralStation.SuspendLayout()
         Me.fraCallingParams.SuspendLayout()
@@ -155,17 +155,17 @@ Partial Class SendFilter
         Me.cmdClose.Text = "Close"
         Me.cmdClose.UseVisualStyleBackColor = True
         '
-        'GrofraButton2
+        'fraButton2
         '
-        Me.GrofraButton2.Controls.Add(Me.chkPhone8)
-        Me.GrofraButton2.Controls.Add(Me.chkPhone7)
-        Me.GrofraButton2.Controls.Add(Me.chkPhone6)
-        Me.GrofraButton2.Location = New System.Drawing.Point(27, 278)
-        Me.GrofraButton2.Name = "GrofraButton2"
-        Me.GrofraButton2.Size = New System.Drawing.Size(152, 109)
-        Me.GrofraButton2.TabIndex = 2
-        Me.GrofraButton2.TabStop = False
-        Me.GrofraButton2.Text = "Call Button 2"
+        Me.fraButton2.Controls.Add(Me.chkPhone8)
+        Me.fraButton2.Controls.Add(Me.chkPhone7)
+        Me.fraButton2.Controls.Add(Me.chkPhone6)
+        Me.fraButton2.Location = New System.Drawing.Point(27, 278)
+        Me.fraButton2.Name = "fraButton2"
+        Me.fraButton2.Size = New System.Drawing.Size(152, 109)
+        Me.fraButton2.TabIndex = 2
+        Me.fraButton2.TabStop = False
+        Me.fraButton2.Text = "Call Button 2"
         '
         'chkPhone8
         '
@@ -433,7 +433,7 @@ Partial Class SendFilter
         Me.Controls.Add(Me.fraCallingParams)
         Me.Controls.Add(Me.fraCentralStation)
         Me.Controls.Add(Me.fraUnitInfo)
-        Me.Controls.Add(Me.GrofraButton2)
+        Me.Controls.Add(Me.fraButton2)
         Me.Controls.Add(Me.cmdClose)
         Me.Controls.Add(Me.cmdSelectAll)
         Me.Controls.Add(Me.cmdClearAll)
@@ -445,8 +445,8 @@ Partial Class SendFilter
         Me.Text = "Send Filter"
         Me.fraPhoneNumbers.ResumeLayout(False)
         Me.fraPhoneNumbers.PerformLayout()
-        Me.GrofraButton2.ResumeLayout(False)
-        Me.GrofraButton2.PerformLayout()
+        Me.fraButton2.ResumeLayout(False)
+        Me.fraButton2.PerformLayout()
         Me.fraUnitInfo.ResumeLayout(False)
         Me.fraUnitInfo.PerformLayout()
         Me.fraCentralStation.ResumeLayout(False)
@@ -466,7 +466,7 @@ Partial Class SendFilter
     Friend WithEvents chkPhone5 As System.Windows.Forms.CheckBox
     Friend WithEvents chkPhone4 As System.Windows.Forms.CheckBox
     Friend WithEvents chkPhone3 As System.Windows.Forms.CheckBox
-    Friend WithEvents GrofraButton2 As System.Windows.Forms.GroupBox
+    Friend WithEvents fraButton2 As System.Windows.Forms.GroupBox
     Friend WithEvents chkPhone8 As System.Windows.Forms.CheckBox
     Friend WithEvents chkPhone7 As System.Windows.Forms.CheckBox
     Friend WithEvents chkPhone6 As System.Windows.Forms.CheckBox

@@ -2,8 +2,8 @@ Public Class About
 
     Private Sub About_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.TextBox1.Text = _
-            vbCrLf & My.Application.Info.Title.ToString & vbCrLf & vbCrLf & _
-            My.Application.Info.Copyright.ToString & vbCrLf & _
+            vbCrLf & My.Application.Info.Title & vbCrLf & vbCrLf & _
+            My.Application.Info.Copyright & vbCrLf & _
             vbCrLf & _
             "Version " & My.Application.Info.Version.Major.ToString & "." & My.Application.Info.Version.Minor.ToString & "." & My.Application.Info.Version.Build.ToString
         ' Cleared first so the default whole-text link does not overlap the one added below.

@@ -11,7 +11,7 @@ Public Class Setup
     'Setup window must handle three arrays: 
     'The phone array stored in Main, call "Phones" coming in from Main
     'The new two-dimensional array in this form, call "EditPhones"
-    'EditPhones2 is a precious-copy-only holder
+    'EditPhones2 holds only the unit copied for pasting
     'We also need the security and unit name arrays
     Dim EditPhones(27, 0)
     Dim EditPhones2(27, 0)

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Public Class Splash
 
     Private Sub Splash_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' Pulls version ouf of version from assembly info
+        ' Pulls the version out of the assembly info
         LblVersion.Text = "Version " & My.Application.Info.Version.Major.ToString() & "." & My.Application.Info.Version.Minor.ToString() & "." & My.Application.Info.Version.Build.ToString()
 
         ' Look at the code below to understand what is going on to pull out the year.
